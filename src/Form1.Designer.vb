@@ -84,7 +84,6 @@ Partial Class Form1
         '
         'SaveFileDialog2
         '
-        Me.SaveFileDialog2.CheckFileExists = True
         Me.SaveFileDialog2.Filter = "Text file|*.txt|Doc file|*.doc"
         Me.SaveFileDialog2.ValidateNames = False
         '

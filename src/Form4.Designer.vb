@@ -73,7 +73,7 @@ Partial Class Form4
         '
         'SaveFileDialog1
         '
-        Me.SaveFileDialog1.CheckFileExists = True
+        Me.SaveFileDialog1.AddExtension = False
         Me.SaveFileDialog1.DefaultExt = "wxx"
         Me.SaveFileDialog1.Filter = """wxx files|*.wxx"""
         Me.SaveFileDialog1.SupportMultiDottedExtensions = True

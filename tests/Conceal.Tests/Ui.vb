@@ -1,0 +1,123 @@
+Imports System.Collections.Concurrent
+Imports System.Reflection
+Imports System.Threading
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Drives the program's forms as a person would: each flow runs on a thread of its own (so the
+''' My.Forms default instances are new), clicks and drops go through the controls' own events,
+''' file dialogs are answered from Answers and message boxes are closed and recorded in Shown.
+''' </summary>
+Module Ui
+    Public ReadOnly Answers As New ConcurrentQueue(Of String)
+    Public ReadOnly Shown As New List(Of String)
+    Private ReadOnly Answered As New Dictionary(Of Form, DateTime)
+    Private ReadOnly Hidden As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+
+    Function Forms() As Conceal.My.MyProject.MyForms
+        Return Conceal.My.MyProject.Forms
+    End Function
+
+    ''' <summary>Runs body on a new thread, answering dialogs meanwhile, and rethrows its failure.</summary>
+    Sub Flow(ByVal body As Action)
+        Dim failure As Exception = Nothing
+        Dim finished As Boolean = False
+        Shown.Clear()
+        Dim closer As New Thread(Sub()
+                                     While Not finished
+                                         Answer()
+                                         Thread.Sleep(50)
+                                     End While
+                                 End Sub)
+        closer.Start()
+        Dim t As New Thread(Sub()
+                                Try
+                                    body()
+                                Catch ex As Exception
+                                    failure = ex
+                                End Try
+                                For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                    f.Dispose()
+                                Next
+                            End Sub)
+        t.SetApartmentState(ApartmentState.STA)
+        t.Start()
+        t.Join()
+        finished = True
+        closer.Join()
+        Answered.Clear()
+        Dim leftover As String = Nothing
+        While Answers.TryDequeue(leftover) : End While
+        If failure IsNot Nothing Then Throw New Exception("flow failed", failure)
+    End Sub
+
+    Private Sub Answer()
+        Dim open As Form()
+        Try
+            open = Application.OpenForms.Cast(Of Form).Where(Function(f) f.Visible).ToArray()
+        Catch ex As InvalidOperationException
+            Return
+        End Try
+        For Each f In open
+            Dim kind As String = f.GetType().Name
+            If kind = "MessageBoxForm" Then
+                SyncLock Shown
+                    Shown.Add(CStr(f.GetType().GetField("msgbox_text", Hidden).GetValue(f)))
+                End SyncLock
+                f.Invoke(Sub() f.Close())
+            ElseIf kind = "DialogForm" Then
+                ' An answer is typed once; a dialog still open a second later refused it and is cancelled.
+                Dim dialog = f.GetType().GetField("owner", Hidden).GetValue(f)
+                Dim name As String = Nothing
+                If Answered.ContainsKey(f) Then
+                    If (DateTime.Now - Answered(f)).TotalSeconds > 1 Then f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
+                ElseIf TypeOf dialog Is FileDialog AndAlso Answers.TryDequeue(name) Then
+                    Answered(f) = DateTime.Now
+                    Dim box = CType(GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(dialog), ComboBox)
+                    f.BeginInvoke(Sub()
+                                      box.Text = name
+                                      f.AcceptButton.PerformClick()
+                                  End Sub)
+                Else
+                    f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
+                End If
+            End If
+        Next
+    End Sub
+
+    ''' <summary>Raises a control's Click (or another protected On... event) as the user would.</summary>
+    Sub Raise(ByVal c As Control, Optional ByVal evt As String = "OnClick", Optional ByVal args As EventArgs = Nothing)
+        c.GetType().GetMethod(evt, Hidden, Nothing, {If(args, EventArgs.Empty).GetType()}, Nothing).Invoke(c, {If(args, EventArgs.Empty)})
+    End Sub
+
+    Sub Drop(ByVal c As Control, ByVal path As String)
+        Dim data As New DataObject(DataFormats.FileDrop, New String() {path})
+        Raise(c, "OnDragDrop", New DragEventArgs(data, 0, 0, 0, DragDropEffects.Move, DragDropEffects.Move))
+    End Sub
+
+    ''' <summary>Pumps this thread's messages until every worker thread of owner has ended.</summary>
+    Sub WaitWorkers(ByVal owner As Object)
+        Dim sw = Stopwatch.StartNew()
+        Do
+            Application.DoEvents()
+            Thread.Sleep(20)
+            Dim busy = owner.GetType().GetFields(Hidden).Where(Function(fi) fi.FieldType Is GetType(Thread)).
+                Select(Function(fi) CType(fi.GetValue(owner), Thread)).Any(Function(th) th IsNot Nothing AndAlso th.IsAlive)
+            If Not busy Then Exit Do
+            If sw.Elapsed.TotalSeconds > 60 Then Throw New TimeoutException("worker still running")
+        Loop
+    End Sub
+
+    Function ShownText() As String
+        SyncLock Shown
+            Return String.Join(" | ", Shown)
+        End SyncLock
+    End Function
+
+    Function TempDir() As String
+        Dim d = Path.Combine(Path.GetTempPath(), "conceal-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(d)
+        Return d
+    End Function
+End Module
