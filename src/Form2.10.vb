@@ -115,10 +115,10 @@ Partial Public Class Form2
                 Dim salty As String = ""
                 ProgressBar2.Enabled = True
                 For x2 = 0 To 7
-                    Dim byt As Integer = (Convert.ToInt32(passwrd_read(x2)) - Convert.ToInt32(keyf1(x2)))
+                    Dim byt As Integer = (Convert.ToInt32(passwrd_read(x2)) - Convert.ToInt32(keyf1(x2 Mod keyf1.Length)))
                     salty = salty & Convert.ToChar(byt)
                 Next
-                Dim salt2 As String = "samplepw"
+                Dim salt2 As String = "garnotro"
                 If String.Compare(salty, salt2) = 0 Then
                     Dim file As New FileStream(fstring3, FileMode.Open, FileAccess.ReadWrite)
                     file.SetLength(file.Length - 8)

@@ -195,7 +195,7 @@ Partial Public Class Form2
                         readbyte2 = Me.aes_readbyt2
                     ElseIf Me.getextlen3 = 3 Then
                         readbyte2 = Me.aes_readbyt3
-                    ElseIf Me.getextlen = 4 Then
+                    ElseIf Me.getextlen3 = 4 Then
                         readbyte2 = Me.aes_readbyt4
                     ElseIf Me.getextlen3 = 5 Then
                         readbyte2 = Me.aes_readbyt5

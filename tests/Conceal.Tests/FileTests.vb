@@ -1,9 +1,10 @@
 ''' <summary>The main window's file jobs: Panel3 -> Form8 -> Form2.func1, Panel4 -> Form9 -> Form2.func2.</summary>
 Public Class FileTests
 
-    Friend Shared Sub Encrypt(ByVal source As String, ByVal destination As String, ByVal password As String, Optional ByVal deleteSource As Boolean = False)
+    ''' <summary>Picks the file (double click, OpenFileDialog3) or drops it on Panel3, then fills Form8.</summary>
+    Friend Shared Sub Encrypt(ByVal source As String, ByVal destination As String, ByVal password As String, Optional ByVal deleteSource As Boolean = False, Optional ByVal pick As Boolean = False)
         Dim F = Forms()
-        Drop(F.Form2.Panel3, source)
+        PickOrDrop(F.Form2.Panel3, source, pick)
         If F.Form8.Button1.Enabled Then
             Answers.Enqueue(destination)
             Raise(F.Form8.Button1)
@@ -14,9 +15,9 @@ Public Class FileTests
         WaitWorkers(F.Form2)
     End Sub
 
-    Friend Shared Sub Decrypt(ByVal xcon As String, ByVal destination As String, ByVal password As String, Optional ByVal deleteEncrypted As Boolean = False)
+    Friend Shared Sub Decrypt(ByVal xcon As String, ByVal destination As String, ByVal password As String, Optional ByVal deleteEncrypted As Boolean = False, Optional ByVal pick As Boolean = False)
         Dim F = Forms()
-        Drop(F.Form2.Panel4, xcon)
+        PickOrDrop(F.Form2.Panel4, xcon, pick)
         If F.Form9.Button1.Enabled Then
             Answers.Enqueue(destination)
             Raise(F.Form9.Button1)
@@ -25,6 +26,15 @@ Public Class FileTests
         F.Form9.CheckBox1.Checked = deleteEncrypted
         Raise(F.Form9.Label3)
         WaitWorkers(F.Form2)
+    End Sub
+
+    Private Shared Sub PickOrDrop(ByVal panel As Panel, ByVal file As String, ByVal pick As Boolean)
+        If pick Then
+            Answers.Enqueue(file)
+            Raise(panel, "OnDoubleClick")
+        Else
+            Drop(panel, file)
+        End If
     End Sub
 
     Private Shared Function Sample(ByVal dir As String, ByVal name As String, ByVal size As Integer) As Byte()
@@ -45,7 +55,7 @@ Public Class FileTests
                  Assert.False(File.Exists(Path.Combine(dir, "secret.part")))
                  Dim sealed = File.ReadAllBytes(xcon)
 
-                 Decrypt(xcon, Path.Combine(dir, "wrong"), "password2")
+                 Decrypt(xcon, Path.Combine(dir, "wrong"), "password2", deleteEncrypted:=True)
                  Assert.Contains("Invalid Password", ShownText())
                  Assert.Equal(sealed, File.ReadAllBytes(xcon))
                  Assert.False(File.Exists(Path.Combine(dir, "wrong.txt")))
@@ -53,6 +63,89 @@ Public Class FileTests
                  Decrypt(xcon, Path.Combine(dir, "back"), "password1")
                  Assert.Equal(data, File.ReadAllBytes(Path.Combine(dir, "back.txt")))
                  Assert.True(File.Exists(Path.Combine(dir, "report.txt")))
+             End Sub)
+    End Sub
+
+    <Theory>
+    <InlineData(2, "docx")>
+    <InlineData(3, "pdf")>
+    <InlineData(4, "html")>
+    Sub Aes_rc2_and_tripledes_round_trip_and_leave_the_xcon_decryptable(ByVal option7 As Integer, ByVal extension As String)
+        Flow(Sub()
+                 Dim F = Forms()
+                 CType(F.Form7.Controls("CheckBox" & option7), CheckBox).Checked = True
+                 Dim dir = TempDir()
+                 Dim data = Sample(dir, "page." & extension, 5000)
+                 Encrypt(Path.Combine(dir, "page." & extension), Path.Combine(dir, "sealed"), "a longer password", pick:=True)
+                 Dim xcon = Path.Combine(dir, "sealed.xcon")
+                 Dim sealed = File.ReadAllBytes(xcon)
+                 Assert.Equal(extension & "aXrXtX".Substring(option7 * 2 - 4, 1) & "#" & extension.Length, Text.Encoding.ASCII.GetString(sealed, sealed.Length - extension.Length - 3, extension.Length + 3))
+
+                 Decrypt(xcon, Path.Combine(dir, "back"), "a longer password", pick:=True)
+                 Assert.Equal(data, File.ReadAllBytes(Path.Combine(dir, "back." & extension)))
+                 Assert.Equal(sealed, File.ReadAllBytes(xcon))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Sub Fast_encrypt_changes_the_source_in_place_and_decrypting_restores_it()
+        Flow(Sub()
+                 Dim F = Forms()
+                 F.Form7.CheckBox1.Checked = True
+                 Dim dir = TempDir()
+                 Dim source = Path.Combine(dir, "photo.jpeg")
+                 Dim data = Sample(dir, "photo.jpeg", 10000)
+                 Encrypt(source, Nothing, "pw")
+                 Dim xcon = Path.Combine(dir, "photo.xcon")
+                 Assert.False(File.Exists(source), ShownText())
+                 Assert.Equal("jpegf#4", File.ReadAllText(xcon).Substring(File.ReadAllText(xcon).Length - 7))
+
+                 Decrypt(xcon, Nothing, "pw")
+                 Assert.False(File.Exists(xcon), ShownText())
+                 Assert.Equal(data, File.ReadAllBytes(source))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Sub Delete_options_remove_the_source_and_then_the_encrypted_file()
+        Flow(Sub()
+                 Dim dir = TempDir()
+                 Dim data = Sample(dir, "plan.odt", 1200)
+                 Encrypt(Path.Combine(dir, "plan.odt"), Path.Combine(dir, "plan"), "password1", deleteSource:=True)
+                 Assert.False(File.Exists(Path.Combine(dir, "plan.odt")))
+                 Decrypt(Path.Combine(dir, "plan.xcon"), Path.Combine(dir, "plan"), "password1", deleteEncrypted:=True)
+                 Assert.False(File.Exists(Path.Combine(dir, "plan.xcon")))
+                 Assert.Equal(data, File.ReadAllBytes(Path.Combine(dir, "plan.odt")))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Sub Panels_refuse_files_that_they_cannot_take()
+        Flow(Sub()
+                 Dim F = Forms()
+                 For Each name In {"done.xcon", "half.part", "long.abcdefghij", "dot."}
+                     Drop(F.Form2.Panel3, Path.Combine(Path.GetTempPath(), name))
+                     Assert.Equal("Invalid file" & vbNewLine & "Cannot Encrypt", F.Form2.Label7.Text)
+                 Next
+                 Drop(F.Form2.Panel4, Path.Combine(Path.GetTempPath(), "plain.txt"))
+                 Assert.Equal("Invalid file" & vbNewLine & "Cannot Decrypt", F.Form2.Label8.Text)
+                 Assert.DoesNotContain(Application.OpenForms.Cast(Of Form)(), Function(open) open.Visible AndAlso (TypeOf open Is Conceal.Form8 OrElse TypeOf open Is Conceal.Form9))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Sub Forgot_password_reads_the_xpwd_file_into_the_password_box()
+        Flow(Sub()
+                 Dim xpwd = Path.Combine(TempDir(), "key.xpwd")
+                 Using tdes As New Security.Cryptography.TripleDESCryptoServiceProvider,
+                       output As New FileStream(xpwd, FileMode.Create),
+                       crypt As New Security.Cryptography.CryptoStream(output, tdes.CreateEncryptor(Text.Encoding.ASCII.GetBytes("cipher07swordfishtriple7"), Text.Encoding.ASCII.GetBytes("cipher07")), Security.Cryptography.CryptoStreamMode.Write)
+                     Dim secret = Text.Encoding.ASCII.GetBytes("horse battery")
+                     crypt.Write(secret, 0, secret.Length)
+                 End Using
+                 Answers.Enqueue(xpwd)
+                 Raise(Forms().Form9.PictureBox1)
+                 Assert.Equal("horse battery", Forms().Form9.TextBox2.Text)
              End Sub)
     End Sub
 End Class

@@ -26,7 +26,10 @@ Module Ui
         Shown.Clear()
         Dim closer As New Thread(Sub()
                                      While Not finished
-                                         Answer()
+                                         Try
+                                             Answer()
+                                         Catch ex As Exception When TypeOf ex Is ObjectDisposedException OrElse TypeOf ex Is InvalidOperationException
+                                         End Try
                                          Thread.Sleep(50)
                                      End While
                                  End Sub)
@@ -53,13 +56,7 @@ Module Ui
     End Sub
 
     Private Sub Answer()
-        Dim open As Form()
-        Try
-            open = Application.OpenForms.Cast(Of Form).Where(Function(f) f.Visible).ToArray()
-        Catch ex As InvalidOperationException
-            Return
-        End Try
-        For Each f In open
+        For Each f In Application.OpenForms.Cast(Of Form).Where(Function(open) open.Visible).ToArray()
             Dim kind As String = f.GetType().Name
             If kind = "MessageBoxForm" Then
                 SyncLock Shown
@@ -96,17 +93,13 @@ Module Ui
         Raise(c, "OnDragDrop", New DragEventArgs(data, 0, 0, 0, DragDropEffects.Move, DragDropEffects.Move))
     End Sub
 
-    ''' <summary>Pumps this thread's messages until every worker thread of owner has ended.</summary>
+    ''' <summary>Waits until every worker thread of owner has ended; pumping messages meanwhile
+    ''' would race the workers, which set this thread's controls directly.</summary>
     Sub WaitWorkers(ByVal owner As Object)
-        Dim sw = Stopwatch.StartNew()
-        Do
-            Application.DoEvents()
-            Thread.Sleep(20)
-            Dim busy = owner.GetType().GetFields(Hidden).Where(Function(fi) fi.FieldType Is GetType(Thread)).
-                Select(Function(fi) CType(fi.GetValue(owner), Thread)).Any(Function(th) th IsNot Nothing AndAlso th.IsAlive)
-            If Not busy Then Exit Do
-            If sw.Elapsed.TotalSeconds > 60 Then Throw New TimeoutException("worker still running")
-        Loop
+        For Each fi In owner.GetType().GetFields(Hidden).Where(Function(field) field.FieldType Is GetType(Thread))
+            Dim worker = CType(fi.GetValue(owner), Thread)
+            If worker IsNot Nothing AndAlso Not worker.Join(60000) Then Throw New TimeoutException(fi.Name & " still running")
+        Next
     End Sub
 
     Function ShownText() As String
