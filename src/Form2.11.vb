@@ -21,7 +21,7 @@ Partial Public Class Form2
 
     End Sub
 
-    Private Sub Button9_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub Button9_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Button9.MouseMove
         If flag_mouseleft = True Then
             Form6.WindowState = FormWindowState.Normal
 
@@ -61,7 +61,7 @@ Partial Public Class Form2
 
     End Sub
 
-    Private Sub Button9_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Button9_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button9.MouseLeave
         flag_mouseleft = True
 
         ' Unless Form6 is pinned, leaving the button fades it out and hides it. A pinned panel is
@@ -187,7 +187,7 @@ Partial Public Class Form2
         Form7.Location = New Drawing.Point(Me.Button4.Location.X + Me.Location.X + 28, Me.Location.Y + Me.Height - 112)
     End Sub
 
-    Private Sub Button9_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Button9_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button9.Click
         If hit3 = True Then
             Do Until Form6.Opacity <= 0.001
                 Form6.Opacity = Form6.Opacity - 0.03
@@ -201,8 +201,8 @@ Partial Public Class Form2
             flag_f2 = True
             Form6.Opacity = 0.001
 
-            Do Until Form1.Opacity >= 0.95
-                Form1.Opacity += 0.03
+            Do Until Form6.Opacity >= 0.95
+                Form6.Opacity += 0.03
                 Threading.Thread.Sleep(3)
 
             Loop
@@ -303,7 +303,7 @@ Partial Public Class Form2
                 Form7.Opacity = Form7.Opacity - 0.03
                 Threading.Thread.Sleep(3)
             Loop
-            Form7.Show()
+            Form7.Hide()
             Form7.Location = New Drawing.Point(Me.Button4.Location.X + Me.Location.X + 28, Me.Location.Y + Me.Height - 112)
         End If
         If hit = False Then

@@ -33,6 +33,7 @@ Partial Public Class Form2
         Me.Label13 = New System.Windows.Forms.Label()
         Me.Button4 = New System.Windows.Forms.Button()
         Me.Button10 = New System.Windows.Forms.Button()
+        Me.Button9 = New System.Windows.Forms.Button()
         Me.TextBox1 = New System.Windows.Forms.TextBox()
         Me.TextBox2 = New System.Windows.Forms.TextBox()
         Me.TextBox3 = New System.Windows.Forms.TextBox()
@@ -252,6 +253,16 @@ Partial Public Class Form2
         Me.Button10.Text = "Text"
         Me.Button10.UseVisualStyleBackColor = False
         '
+        'Button9
+        '
+        Me.Button9.BackColor = System.Drawing.SystemColors.Control
+        Me.Button9.Location = New System.Drawing.Point(184, 280)
+        Me.Button9.Name = "Button9"
+        Me.Button9.Size = New System.Drawing.Size(80, 23)
+        Me.Button9.TabIndex = 5
+        Me.Button9.Text = "Folder"
+        Me.Button9.UseVisualStyleBackColor = False
+        '
         'Controls that the code only enables, fills or reads
         '
         For Each hidden As System.Windows.Forms.Control In New System.Windows.Forms.Control() {Me.TextBox1, Me.TextBox2, Me.TextBox3, Me.TextBox4, Me.TextBox5, Me.TextBox6, Me.Button1, Me.Button6, Me.Button7, Me.Button8, Me.CheckBox4}
@@ -285,6 +296,7 @@ Partial Public Class Form2
         Me.Controls.Add(Me.Label13)
         Me.Controls.Add(Me.Button4)
         Me.Controls.Add(Me.Button10)
+        Me.Controls.Add(Me.Button9)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
         Me.Name = "Form2"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen

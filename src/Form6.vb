@@ -108,6 +108,7 @@ Partial Public Class Form6
                 ProgressBar1.Value = 0
                 Label2.Text = ""
             End If
+            cryptf_s.FlushFinalBlock()
             create_header()
 
             cryptf_s.Close()
@@ -176,13 +177,16 @@ Partial Public Class Form6
             ProgressBar2.Minimum = 0
             ProgressBar2.Maximum = 100
             ProgressBar2.Value = 0
+            ' The files' bytes, from h_point up to the header, are one encrypted stream.
+            cryptf2 = New DESCryptoServiceProvider
+            cryptf2.Key = System.Text.Encoding.ASCII.GetBytes("cipher07")
+            cryptf2.IV = System.Text.Encoding.ASCII.GetBytes("cipher07")
+            Dim region(CInt(fstream.Length - 20 - h_point) - 1) As Byte
+            fstream.Read(region, 0, region.Length)
+            cryptf_s2 = New CryptoStream(New MemoryStream(region), cryptf2.CreateDecryptor, CryptoStreamMode.Read)
             For i = 0 To (no_lines - 1)
                 create_folder(path_strings(i))
-                Dim f2 As New FileStream(dest_folder + "\" + path_strings(i), FileMode.Create, FileAccess.Write)
-                cryptf2 = New DESCryptoServiceProvider
-                cryptf2.Key = System.Text.Encoding.ASCII.GetBytes("cipher07")
-                cryptf2.IV = System.Text.Encoding.ASCII.GetBytes("cipher07")
-                cryptf_s2 = New CryptoStream(f2, cryptf2.CreateDecryptor, CryptoStreamMode.Write)
+                Dim f2 As New FileStream(dest_folder + path_strings(i), FileMode.Create, FileAccess.Write)
                 flen2 = path_lengths(i)
                 countbytef2 = 0
                 If no_lines > 1 Then
@@ -197,12 +201,12 @@ Partial Public Class Form6
                         d2 = flen2 - countbytef2
                     End If
                     Dim buffer2(d2) As Byte
-                    fstream.Read(buffer2, 0, d2)
-                    f2.Seek(0, SeekOrigin.Begin)
-                    cryptf_s2.Write(buffer2, 0, d2)
+                    cryptf_s2.Read(buffer2, 0, d2)
+                    f2.Write(buffer2, 0, d2)
                     countbytef2 += d2
                     Label3.Text = ProgressBar2.Value.ToString + "%"
                 End While
+                f2.Close()
             Next
             If (ProgressBar2.Value = 100) Then
                 MsgBox("Folder Succeessfully decrypted", MsgBoxStyle.Information)
@@ -221,11 +225,11 @@ Partial Public Class Form6
         Dim j = path.LastIndexOf("\")
         Dim dest_path = dest_folder
         path = path.Substring(1)
-        Dim i As Integer = path.IndexOf("\")
+        Dim i As Integer = path.IndexOf(IO.Path.DirectorySeparatorChar)
         While (i >= 0)
-            dest_path = dest_path & "\" & path.Substring(0, i)
+            dest_path = dest_path & IO.Path.DirectorySeparatorChar & path.Substring(0, i)
             path = path.Substring(i + 1)
-            i = path.IndexOf("\")
+            i = path.IndexOf(IO.Path.DirectorySeparatorChar)
             If Not System.IO.Directory.Exists(dest_path) Then
                 System.IO.Directory.CreateDirectory(dest_path)
             End If

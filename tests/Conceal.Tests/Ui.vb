@@ -69,11 +69,14 @@ Module Ui
                 Dim name As String = Nothing
                 If Answered.ContainsKey(f) Then
                     If (DateTime.Now - Answered(f)).TotalSeconds > 1 Then f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
-                ElseIf TypeOf dialog Is FileDialog AndAlso Answers.TryDequeue(name) Then
+                ElseIf Answers.TryDequeue(name) Then
                     Answered(f) = DateTime.Now
-                    Dim box = CType(GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(dialog), ComboBox)
                     f.BeginInvoke(Sub()
-                                      box.Text = name
+                                      If TypeOf dialog Is FileDialog Then
+                                          CType(GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(dialog), ComboBox).Text = name
+                                      Else
+                                          CType(dialog, FolderBrowserDialog).SelectedPath = name
+                                      End If
                                       f.AcceptButton.PerformClick()
                                   End Sub)
                 Else
