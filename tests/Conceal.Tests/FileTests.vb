@@ -148,4 +148,32 @@ Public Class FileTests
                  Assert.Equal("horse battery", Forms().Form9.TextBox2.Text)
              End Sub)
     End Sub
+
+    <Fact>
+    Sub Abort_stops_a_running_encryption_and_removes_its_part_file()
+        Flow(Sub()
+                 Dim F = Forms()
+                 Dim dir = TempDir()
+                 Dim source = Path.Combine(dir, "movie.avi")
+                 Using big As New FileStream(source, FileMode.Create)
+                     big.SetLength(300000000)
+                 End Using
+                 Drop(F.Form2.Panel3, source)
+                 Answers.Enqueue(Path.Combine(dir, "movie"))
+                 Raise(F.Form8.Button1)
+                 F.Form8.TextBox1.Text = "password1"
+                 Raise(F.Form8.Label3)
+                 While Not F.Form2.bool_chk
+                     Threading.Thread.Sleep(10)
+                 End While
+                 SayYes = True
+                 Raise(F.Form2.PictureBox7)
+                 WaitWorkers(F.Form2)
+                 Assert.Contains("Encryption Aborted", ShownText())
+                 Assert.False(File.Exists(Path.Combine(dir, "movie.part")))
+                 Assert.False(File.Exists(Path.Combine(dir, "movie.xcon")))
+                 Assert.True(File.Exists(source))
+                 File.Delete(source)
+             End Sub)
+    End Sub
 End Class

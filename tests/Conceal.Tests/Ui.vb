@@ -12,6 +12,7 @@ Imports System.Threading
 Module Ui
     Public ReadOnly Answers As New ConcurrentQueue(Of String)
     Public ReadOnly Shown As New List(Of String)
+    Public SayYes As Boolean
     Private ReadOnly Answered As New Dictionary(Of Form, DateTime)
     Private ReadOnly Hidden As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
 
@@ -49,6 +50,7 @@ Module Ui
         t.Join()
         finished = True
         closer.Join()
+        SayYes = False
         Answered.Clear()
         Dim leftover As String = Nothing
         While Answers.TryDequeue(leftover) : End While
@@ -62,7 +64,8 @@ Module Ui
                 SyncLock Shown
                     Shown.Add(CStr(f.GetType().GetField("msgbox_text", Hidden).GetValue(f)))
                 End SyncLock
-                f.Invoke(Sub() f.Close())
+                Dim yes = f.Controls.OfType(Of Button)().FirstOrDefault(Function(button) button.Text.Replace("&", "") = "Yes")
+                If SayYes AndAlso yes IsNot Nothing Then f.Invoke(Sub() yes.PerformClick()) Else f.Invoke(Sub() f.Close())
             ElseIf kind = "DialogForm" Then
                 ' An answer is typed once; a dialog still open a second later refused it and is cancelled.
                 Dim dialog = f.GetType().GetField("owner", Hidden).GetValue(f)
