@@ -190,11 +190,8 @@ Public Class Form9
                         Form2.Focus()
                         Form2.Enabled = True
                         Form1.Enabled = True
-                        If CheckBox1.Checked = True Then
-                            bool2 = True
-                            Form2.check2(bool2)
-
-                        End If
+                        bool2 = CheckBox1.Checked
+                        Form2.check2(bool2)
                         Form2.func2(TextBox2.Text)
                         Me.Close()
                     End If
@@ -263,11 +260,8 @@ Public Class Form9
                         Form2.Focus()
                         Form2.Enabled = True
                         Form1.Enabled = True
-                        If CheckBox1.Checked = True Then
-                            bool2 = True
-                            Form2.check2(bool2)
-
-                        End If
+                        bool2 = CheckBox1.Checked
+                        Form2.check2(bool2)
                         Form2.func2(TextBox2.Text)
                         Me.Close()
                     End If

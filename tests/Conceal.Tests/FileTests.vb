@@ -116,6 +116,11 @@ Public Class FileTests
                  Decrypt(Path.Combine(dir, "plan.xcon"), Path.Combine(dir, "plan"), "password1", deleteEncrypted:=True)
                  Assert.False(File.Exists(Path.Combine(dir, "plan.xcon")))
                  Assert.Equal(data, File.ReadAllBytes(Path.Combine(dir, "plan.odt")))
+
+                 Encrypt(Path.Combine(dir, "plan.odt"), Path.Combine(dir, "again"), "password1")
+                 Decrypt(Path.Combine(dir, "again.xcon"), Path.Combine(dir, "again"), "password1")
+                 Assert.True(File.Exists(Path.Combine(dir, "plan.odt")))
+                 Assert.True(File.Exists(Path.Combine(dir, "again.xcon")))
              End Sub)
     End Sub
 
