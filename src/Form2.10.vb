@@ -142,6 +142,7 @@ Partial Public Class Form2
                         file.WriteByte(CByte(newByte))
                         a = a + 1
                         b = b + 1
+                        If a = 1 Then
                         ProgressBar2.Value = 40
                         Dim ts2 As Long = stopt2.ElapsedMilliseconds
                         Label_d.Text = ProgressBar2.Value.ToString & "%" + "  Decrypted"
@@ -171,6 +172,7 @@ Partial Public Class Form2
                         Label8.Text = "Decrypting File" + vbCrLf + vbCrLf + getname.ToString
                         Label9.Text = ""
                         Label11.Text = ""
+                        End If
                     End While
                     a = 0
                     b = 0
@@ -185,6 +187,7 @@ Partial Public Class Form2
                         End If
                         file.WriteByte(CByte(newByte2))
 
+                        If a = 0 Then
                         ProgressBar2.Value = 90
                         Dim ts2 As Long = stopt2.ElapsedMilliseconds
                         Label_d.Text = ProgressBar2.Value.ToString & "%" + "  Decrypted"
@@ -202,6 +205,7 @@ Partial Public Class Form2
                                 Label13.Location = New Point(392, 239)
                                 Label13.Text = Convert.ToInt32(TimeLeft2).ToString + "  sec. Remaining"
                             End If
+                        End If
                         End If
                         a = a + 1
                         b = b + 1

@@ -50,6 +50,7 @@ Partial Public Class Form2
                 infile.Seek(-1, SeekOrigin.Current)
                 output = (input + Convert.ToInt32(keyf(j Mod keyf.Length))) Mod 256
                 infile.WriteByte(output)
+                If i = 0 Then
                 ProgressBar1.Value = 40
                 Dim ts As Long = time.ElapsedMilliseconds
                 Label1.Text = (ProgressBar1.Value).ToString() & "%  Encrypted"
@@ -68,6 +69,7 @@ Partial Public Class Form2
                         Label12.Text = CStr(Fix(seconds).ToString() & "  sec. Remaining")
                     End If
                 End If
+                End If
                 i = i + 1
                 j = j + 1
             Loop
@@ -80,6 +82,7 @@ Partial Public Class Form2
                 infile.Seek(-1, SeekOrigin.Current)
                 output = (input + Convert.ToInt32(keyf(j Mod keyf.Length))) Mod 256
                 infile.WriteByte(output)
+                If i = 0 Then
                 ProgressBar1.Value = 90
                 Dim ts As Long = time.ElapsedMilliseconds
                 Label1.Text = (ProgressBar1.Value).ToString() & "%  Encrypted"
@@ -97,6 +100,7 @@ Partial Public Class Form2
                         Label12.Location = New Point(392, 198)
                         Label12.Text = CStr(Fix(seconds).ToString() & "  sec. Remaining")
                     End If
+                End If
                 End If
                 i = i + 1
                 j = j + 1

@@ -91,10 +91,11 @@ Public Class FileTests
     Sub Fast_encrypt_changes_the_source_in_place_and_decrypting_restores_it()
         Flow(Sub()
                  Dim F = Forms()
+                 F.Form2.Show()
                  F.Form7.CheckBox1.Checked = True
                  Dim dir = TempDir()
                  Dim source = Path.Combine(dir, "photo.jpeg")
-                 Dim data = Sample(dir, "photo.jpeg", 10000)
+                 Dim data = Sample(dir, "photo.jpeg", 100000)
                  Encrypt(source, Nothing, "pw")
                  Dim xcon = Path.Combine(dir, "photo.xcon")
                  Assert.False(File.Exists(source), ShownText())

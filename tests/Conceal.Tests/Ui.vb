@@ -58,6 +58,10 @@ Module Ui
     End Sub
 
     Private Sub Answer()
+        ' Dialogs are shown again by the same form: one that has closed waits for a new answer.
+        For Each done In Answered.Keys.Where(Function(f) Not f.Visible).ToArray()
+            Answered.Remove(done)
+        Next
         For Each f In Application.OpenForms.Cast(Of Form).Where(Function(open) open.Visible).ToArray()
             Dim kind As String = f.GetType().Name
             If kind = "MessageBoxForm" Then
@@ -99,12 +103,18 @@ Module Ui
         Raise(c, "OnDragDrop", New DragEventArgs(data, 0, 0, 0, DragDropEffects.Move, DragDropEffects.Move))
     End Sub
 
-    ''' <summary>Waits until every worker thread of owner has ended; pumping messages meanwhile
-    ''' would race the workers, which set this thread's controls directly.</summary>
+    ''' <summary>Waits until every worker thread of owner has ended. Messages are pumped meanwhile, as
+    ''' the program's loop would, only while owner is on screen: the workers set this thread's
+    ''' controls directly, which Mono's painting survives only when they do so a few times.</summary>
     Sub WaitWorkers(ByVal owner As Object)
         For Each fi In owner.GetType().GetFields(Hidden).Where(Function(field) field.FieldType Is GetType(Thread))
             Dim worker = CType(fi.GetValue(owner), Thread)
-            If worker IsNot Nothing AndAlso Not worker.Join(60000) Then Throw New TimeoutException(fi.Name & " still running")
+            Dim until = DateTime.Now.AddSeconds(60)
+            While worker IsNot Nothing AndAlso worker.IsAlive AndAlso DateTime.Now < until
+                If CType(owner, Form).Visible Then Application.DoEvents()
+                Thread.Sleep(10)
+            End While
+            If worker IsNot Nothing AndAlso worker.IsAlive Then Throw New TimeoutException(fi.Name & " still running")
         Next
     End Sub
 
