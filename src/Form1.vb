@@ -91,7 +91,7 @@ Public Class Form1
     Public Sub encrypt(ByVal save_path As String)
         Try
 
-            Dim fstream As New FileStream(save_path, IO.FileMode.OpenOrCreate, IO.FileAccess.Write)
+            Dim fstream As New FileStream(save_path, IO.FileMode.Create, IO.FileAccess.Write)
             Dim descry As New DESCryptoServiceProvider
             descry.Key = keyg
             descry.IV = keyg
@@ -186,7 +186,7 @@ Public Class Form1
 
     Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Try
-            If proc1.ProcessName.ToString() = "Encryption.exe" Then
+            If proc1 IsNot Nothing AndAlso proc1.ProcessName.ToString() = "Encryption.exe" Then
                 proc1.Kill()
             End If
 

@@ -27,6 +27,21 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Sub Quitting_after_the_text_panel_was_shown_closes_every_window_without_a_late_message()
+        Flow(Sub()
+                 Dim F = Forms()
+                 F.Form2.Show()
+                 Raise(F.Form2.Button10, "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, 5, 5, 0))
+                 Assert.True(F.Form1.Visible)
+                 SayYes = True
+                 Raise(F.Form2.PictureBox2)
+                 Assert.False(IsOpen(GetType(Conceal.Form2)))
+                 Assert.False(IsOpen(GetType(Conceal.Form1)))
+                 Assert.Equal("Quit Conceal ?", ShownText().Trim())
+             End Sub)
+    End Sub
+
+    <Fact>
     Sub Options_button_shows_Form7_and_hides_it_again()
         Flow(Sub()
                  Dim F = Forms()

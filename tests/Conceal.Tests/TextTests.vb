@@ -27,6 +27,18 @@ Public Class TextTests
                  F.Form5.TextBox1.Text = "pass"
                  Raise(F.Form5.Button1)
                  Assert.Equal("meet at noon", F.Form1.RichTextBox1.Text)
+
+                 ' A shorter text encrypted over the same file replaces it whole.
+                 F.Form1.RichTextBox1.Text = "short"
+                 Raise(F.Form1.Button1)
+                 F.Form4.TextBox1.Text = "pass"
+                 Answers.Enqueue(Path.Combine(dir, "notes"))
+                 Raise(F.Form4.Button1)
+                 Answers.Enqueue(Path.Combine(dir, "notes.wxx"))
+                 Raise(F.Form1.Button2)
+                 F.Form5.TextBox1.Text = "pass"
+                 Raise(F.Form5.Button1)
+                 Assert.Equal("short", F.Form1.RichTextBox1.Text)
              End Sub)
     End Sub
 
