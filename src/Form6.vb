@@ -215,7 +215,6 @@ Partial Public Class Form6
             End If
             cryptf_s2.Close()
             fstream.Close()
-            recover_folder.Abort()
         Catch ex As Exception
             MsgBox(ex.ToString)
         End Try

@@ -30,6 +30,8 @@ Public Class FolderTests
                  For Each pair In files
                      Assert.Equal(pair.Value, File.ReadAllBytes(Path.Combine(restored, pair.Key)))
                  Next
+                 Assert.Contains("Folder Succeessfully decrypted", ShownText())
+                 Assert.DoesNotContain("Exception", ShownText())
              End Sub)
     End Sub
 End Class
