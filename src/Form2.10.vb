@@ -151,11 +151,11 @@ Partial Public Class Form2
                             Label13.Text = ""
                         Else
                             Dim TimeLeft As Integer = CInt(((ts2 / 1000) / (ProgressBar2.Value)) * (100 - ProgressBar2.Value))
-                            If TimeLeft > 60 And TimeLeft < 3600 Then
+                            If TimeLeft >= 60 And TimeLeft < 3600 Then
                                 Label13.Location = New Point(322, 239)
-                                Label13.Text = (Convert.ToInt32(TimeLeft / 60).ToString) & "  min.  " & (TimeLeft Mod 60) & "  sec. Remaining"
-                            ElseIf TimeLeft > 3600 Then
-                                Label13.Text = (Convert.ToInt32(TimeLeft / 3600).ToString) & "  hrs.  " & (TimeLeft Mod 60) & "  min.  " & (TimeLeft Mod 3600) & "  sec. Remaining"
+                                Label13.Text = ((TimeLeft \ 60).ToString) & "  min.  " & (TimeLeft Mod 60) & "  sec. Remaining"
+                            ElseIf TimeLeft >= 3600 Then
+                                Label13.Text = ((TimeLeft \ 3600).ToString) & "  hrs.  " & ((TimeLeft Mod 3600) \ 60) & "  min.  " & (TimeLeft Mod 60) & "  sec. Remaining"
                             ElseIf TimeLeft < 60 Then
                                 Label13.Location = New Point(392, 239)
                                 Label13.Text = Convert.ToInt32(TimeLeft).ToString + "  sec. Remaining"
@@ -196,11 +196,11 @@ Partial Public Class Form2
                             Label13.Text = ""
                         Else
                             Dim TimeLeft2 As Integer = CInt(((ts2 / 1000) / (ProgressBar2.Value)) * (100 - ProgressBar2.Value))
-                            If TimeLeft2 > 60 And TimeLeft2 < 3600 Then
+                            If TimeLeft2 >= 60 And TimeLeft2 < 3600 Then
                                 Label13.Location = New Point(322, 239)
-                                Label13.Text = (Convert.ToInt32(TimeLeft2 / 60).ToString) & "  min.  " & (TimeLeft2 Mod 60) & "  sec. Remaining"
-                            ElseIf TimeLeft2 > 3600 Then
-                                Label13.Text = (Convert.ToInt32(TimeLeft2 / 3600).ToString) & "  hrs.  " & (TimeLeft2 Mod 60) & "  min.  " & (TimeLeft2 Mod 3600) & "  sec. Remaining"
+                                Label13.Text = ((TimeLeft2 \ 60).ToString) & "  min.  " & (TimeLeft2 Mod 60) & "  sec. Remaining"
+                            ElseIf TimeLeft2 >= 3600 Then
+                                Label13.Text = ((TimeLeft2 \ 3600).ToString) & "  hrs.  " & ((TimeLeft2 Mod 3600) \ 60) & "  min.  " & (TimeLeft2 Mod 60) & "  sec. Remaining"
                             ElseIf TimeLeft2 < 60 Then
                                 Label13.Location = New Point(392, 239)
                                 Label13.Text = Convert.ToInt32(TimeLeft2).ToString + "  sec. Remaining"

@@ -116,10 +116,10 @@ Partial Public Class Form2
                 Else
                     Dim eta2 As Integer = (timer1 / 1000) / (Me.ProgressBar1.Value) * (100 - Me.ProgressBar1.Value)
 
-                    If (eta2 > 60 And eta2 < 3600) Then
+                    If (eta2 >= 60 And eta2 < 3600) Then
                         Me.Label12.Location = New System.Drawing.Point(352, 198)
                         Me.Label12.Text = ((eta2 \ 60).ToString) & "  min.  " & (eta2 Mod 60) & "  sec. Remaining"
-                    ElseIf (eta2 > 3600) Then
+                    ElseIf (eta2 >= 3600) Then
                         Me.Label12.Text = ((eta2 \ 3600).ToString) & "  hrs.  " & ((eta2 Mod 3600) \ 60) & "  min.  " & (eta2 Mod 60) & "  sec. Remaining"
                     ElseIf (eta2 < 60) Then
                         Me.Label12.Location = New System.Drawing.Point(392, 198)

@@ -84,11 +84,11 @@ Partial Public Class Form2
 
                     rem_ = (((clock1 / 1000) / ProgressBar1.Value) * (100 - ProgressBar1.Value))
 
-                    If rem_ > 60 And rem_ < 3600 Then
+                    If rem_ >= 60 And rem_ < 3600 Then
                         Me.Label12.Location = New System.Drawing.Point(352, 198)
                         Me.Label12.Text = Convert.ToInt32(rem_ \ 60).ToString & "  min.  " & (rem_ Mod 60) & "  sec. Remaining"
 
-                    ElseIf rem_ > 3600 Then
+                    ElseIf rem_ >= 3600 Then
                         Me.Label12.Text = Convert.ToInt32(rem_ \ 3600).ToString & "  hrs.  " & ((rem_ Mod 3600) \ 60) & "  min.  " & (rem_ Mod 60) & "  sec. Remaining"
 
                     ElseIf rem_ < 60 Then
@@ -365,11 +365,11 @@ Partial Public Class Form2
 
                     rem_ = (((clock1 / 1000) / ProgressBar1.Value) * (100 - ProgressBar1.Value))
 
-                    If rem_ > 60 And rem_ < 3600 Then
+                    If rem_ >= 60 And rem_ < 3600 Then
                         Me.Label12.Location = New System.Drawing.Point(352, 198)
                         Me.Label12.Text = Convert.ToInt32(rem_ \ 60).ToString & "  min.  " & (rem_ Mod 60) & "  sec. Remaining"
 
-                    ElseIf rem_ > 3600 Then
+                    ElseIf rem_ >= 3600 Then
                         Me.Label12.Text = Convert.ToInt32(rem_ \ 3600).ToString & "  hrs.  " & ((rem_ Mod 3600) \ 60) & "  min.  " & (rem_ Mod 60) & "  sec. Remaining"
 
                     ElseIf rem_ < 60 Then

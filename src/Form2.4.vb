@@ -55,10 +55,10 @@ Partial Public Class Form2
                     Me.Label12.Text = ""
                 Else
                     Dim remain_60 As Integer = (clock1 / 1000) / ProgressBar1.Value * (100 - ProgressBar1.Value)
-                    If remain_60 > 60 And remain_60 < 3600 Then
+                    If remain_60 >= 60 And remain_60 < 3600 Then
                         Me.Label12.Location = New Point(352, 198)
                         Me.Label12.Text = (remain_60 \ 60).ToString & "  min.  " & remain_60 Mod 60 & "  sec. Remaining"
-                    ElseIf remain_60 > 3600 Then
+                    ElseIf remain_60 >= 3600 Then
                         Me.Label12.Text = (remain_60 \ 3600).ToString & "  hrs.  " & (remain_60 Mod 3600) \ 60 & "  min.  " & remain_60 Mod 60 & "  sec. Remaining"
                     ElseIf remain_60 < 60 Then
                         Me.Label12.Location = New Point(392, 198)

@@ -140,10 +140,10 @@ Partial Public Class Form2
                     Else
                         Dim CT As Integer
                         CT = CInt((ET / 1000) / ProgressBar2.Value * (100 - ProgressBar2.Value))
-                        If CT > 60 And CT < 3600 Then
+                        If CT >= 60 And CT < 3600 Then
                             Label13.Location = New Point(322, 239)
                             Label13.Text = (CT \ 60).ToString & "  min.  " & CT Mod 60 & "  sec. Remaining"
-                        ElseIf CT > 3600 Then
+                        ElseIf CT >= 3600 Then
                             Label13.Location = New Point(302, 239)
                             Label13.Text = (CT \ 3600).ToString & "  hrs.  " & ((CT Mod 3600) \ 60) & "  min.  " & (CT Mod 60) & "  sec. Remaining"
                         ElseIf CT < 60 Then

@@ -160,10 +160,10 @@ Partial Public Class Form2
                         Dim t1 As Integer = 0
                         t1 = Math.Round(t / 1000 / Me.ProgressBar2.Value * (100 - Me.ProgressBar2.Value))
 
-                        If t1 > 60 And t1 < 3600 Then
+                        If t1 >= 60 And t1 < 3600 Then
                             Me.Label13.Location = New Point(322, 239)
                             Me.Label13.Text = (t1 \ 60).ToString & "  min.  " & (t1 Mod 60) & "  sec. Remaining"
-                        ElseIf t1 > 3600 Then
+                        ElseIf t1 >= 3600 Then
                             Me.Label13.Text = (t1 \ 3600).ToString & "  hrs.  " & ((t1 Mod 3600) \ 60) & "  min.  " & (t1 Mod 60) & "  sec. Remaining"
                         ElseIf t1 < 60 Then
                             Me.Label13.Location = New Point(392, 239)

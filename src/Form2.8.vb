@@ -167,13 +167,13 @@ Partial Public Class Form2
                         Me.Label13.Text = ""
                     Else
                         time_remain_sec_2 = ((time_millisec_2 / 1000) / Me.ProgressBar2.Value) * (100 - Me.ProgressBar2.Value)
-                        If time_remain_sec_2 > 60 And time_remain_sec_2 < 3600 Then
+                        If time_remain_sec_2 >= 60 And time_remain_sec_2 < 3600 Then
 
                             Me.Label13.Location = New Point(322, 239)
 
                             Me.Label13.Text = (time_remain_sec_2 \ 60).ToString & "  min.  " & (time_remain_sec_2 Mod 60) & "  sec. Remaining"
 
-                        ElseIf time_remain_sec_2 > 3600 Then
+                        ElseIf time_remain_sec_2 >= 3600 Then
                             Me.Label13.Text = (time_remain_sec_2 \ 3600).ToString & "  hrs.  " & ((time_remain_sec_2 Mod 3600) \ 60) & "  min.  " & (time_remain_sec_2 Mod 60) & "  sec. Remaining"
                         ElseIf time_remain_sec_2 < 60 Then
                             Me.Label13.Location = New Point(392, 239)

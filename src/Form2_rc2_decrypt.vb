@@ -159,11 +159,11 @@ Partial Public Class Form2
 
                     Else
                         time_remaining_int = (time_remaining / 1000 / ProgressBar2.Value) * (100 - ProgressBar2.Value)
-                        If time_remaining_int > 60 And time_remaining_int < 3600 Then
+                        If time_remaining_int >= 60 And time_remaining_int < 3600 Then
                             Label13.Location = New Point(322, 239)
                             Label13.Text = (time_remaining_int \ 60).ToString & "  min.  " & time_remaining_int Mod 60 & "  sec. Remaining"
 
-                        ElseIf time_remaining_int > 3600 Then
+                        ElseIf time_remaining_int >= 3600 Then
                             Label13.Text = (time_remaining_int \ 3600).ToString & "  hrs.  " & (time_remaining_int Mod 3600) \ 60 & "  min.  " & time_remaining_int Mod 60 & "  sec. Remaining"
 
                         ElseIf time_remaining_int < 60 Then

@@ -59,10 +59,10 @@ Partial Public Class Form2
                     Label12.Text = ""
                 Else
                     Dim seconds As Integer = (ts / 1000 / ProgressBar1.Value * (100 - ProgressBar1.Value))
-                    If seconds > 60 And seconds < 3600 Then
+                    If seconds >= 60 And seconds < 3600 Then
                         Label12.Location = New Point(352, 198)
                         Label12.Text = CStr((seconds \ 60).ToString() & "  min.  " & seconds Mod 60 & "  sec. Remaining")
-                    ElseIf seconds > 3600 Then
+                    ElseIf seconds >= 3600 Then
                         Label12.Text = CStr((seconds \ 3600).ToString() & "  hrs.  " & (seconds Mod 3600) \ 60 & "  min.  " & seconds Mod 60 & "  sec. Remaining")
                     ElseIf seconds < 60 Then
                         Label12.Location = New Point(392, 198)
@@ -91,10 +91,10 @@ Partial Public Class Form2
                     Label12.Text = ""
                 Else
                     Dim seconds As Integer = (ts / 1000 / ProgressBar1.Value * (100 - ProgressBar1.Value))
-                    If seconds > 60 And seconds < 3600 Then
+                    If seconds >= 60 And seconds < 3600 Then
                         Label12.Location = New Point(352, 198)
                         Label12.Text = CStr((seconds \ 60).ToString() & "  min.  " & seconds Mod 60 & "  sec. Remaining")
-                    ElseIf seconds > 3600 Then
+                    ElseIf seconds >= 3600 Then
                         Label12.Text = CStr((seconds \ 3600).ToString() & "  hrs.  " & (seconds Mod 3600) \ 60 & "  min.  " & seconds Mod 60 & "  sec. Remaining")
                     ElseIf seconds < 60 Then
                         Label12.Location = New Point(392, 198)
