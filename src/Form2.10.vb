@@ -4,6 +4,8 @@ Partial Public Class Form2
     Inherits System.Windows.Forms.Form
 
     Public Sub fast_decrypt()
+        ' Trailers cut off the .xcon so far: 1 the extension, 2 the key as well.
+        Dim cut As Integer = 0
         Try
             bool_chk2 = True
             bool_fast = True
@@ -78,6 +80,7 @@ Partial Public Class Form2
                 stream1.Close()
 
             Else
+                stream1.Close()
                 MsgBox("Unsupported Extension", MsgBoxStyle.Critical)
                 PictureBox2.Enabled = True
                 Dim close6 As Image = My.Resources.Resources.close_2
@@ -97,6 +100,7 @@ Partial Public Class Form2
                 bool_fast = False
                 Exit Sub
             End If
+            cut = 1
 
             Dim stream2 As New FileStream(fstring3, FileMode.Open, FileAccess.ReadWrite)
             stream2.Seek(-8, SeekOrigin.End)
@@ -107,6 +111,7 @@ Partial Public Class Form2
             If String.Compare(header_fast2, salt) = 0 Then
                 Dim stream3 As New FileStream(fstring3, FileMode.Open, FileAccess.ReadWrite)
                 stream3.SetLength(stream3.Length - 8)
+                cut = 2
                 stream3.Seek(-8, SeekOrigin.End)
                 Dim passwrd_read As Byte() = New Byte(7) {}
                 stream3.Read(passwrd_read, 0, 8)
@@ -122,6 +127,8 @@ Partial Public Class Form2
                 If String.Compare(salty, salt2) = 0 Then
                     Dim file As New FileStream(fstring3, FileMode.Open, FileAccess.ReadWrite)
                     file.SetLength(file.Length - 8)
+                    ' From here on the file is decrypted in place and can no longer take its trailers back.
+                    cut = 0
                     Dim blockAmount As Integer
                     If file.Length > 4096 Then
                         blockAmount = 2048
@@ -274,6 +281,8 @@ Partial Public Class Form2
                     End If
                     bool_chk2 = False
                     bool_fast = False
+                Else
+                    Throw New Exception("Invalid Password")
                 End If
             Else
                 MsgBox("Invalid Password", MsgBoxStyle.Critical)
@@ -329,38 +338,41 @@ Partial Public Class Form2
         Catch ex As Exception
             MsgBox(ex.ToString)
             MsgBox("Decryption Failed", MsgBoxStyle.Critical)
-            Dim stream6 As New FileStream(fstring3, FileMode.Open, FileAccess.ReadWrite)
-            stream6.SetLength(stream6.Length + 8)
-            stream6.Seek(-8, SeekOrigin.End)
-            stream6.Write(header_fast, 0, 8)
-            stream6.Close()
-
-            Dim stream4 As New FileStream(fstring3, FileMode.Open, FileAccess.ReadWrite)
-            stream4.SetLength(stream4.Length + (getextlen2 + 3))
-            stream4.Seek(-(getextlen2 + 3), SeekOrigin.End)
-            Dim write4(CInt(getextlen2 + 3)) As Byte
-            If getextlen2 = 1 Then
-                write4 = fast_readbyt1
-            ElseIf getextlen2 = 2 Then
-                write4 = fast_readbyt2
-            ElseIf getextlen2 = 3 Then
-                write4 = fast_readbyt3
-            ElseIf getextlen2 = 4 Then
-                write4 = fast_readbyt4
-            ElseIf getextlen2 = 5 Then
-                write4 = fast_readbyt5
-            ElseIf getextlen2 = 6 Then
-                write4 = fast_readbyt6
-            ElseIf getextlen2 = 7 Then
-                write4 = fast_readbyt7
-            ElseIf getextlen2 = 8 Then
-                write4 = fast_readbyt8
-            ElseIf getextlen2 = 9 Then
-                write4 = fast_readbyt9
-            Else
+            If cut > 0 Then
+                If cut = 2 Then
+                    Dim stream6 As New FileStream(fstring3, FileMode.Open, FileAccess.ReadWrite)
+                    stream6.SetLength(stream6.Length + 8)
+                    stream6.Seek(-8, SeekOrigin.End)
+                    stream6.Write(header_fast, 0, 8)
+                    stream6.Close()
+                End If
+                Dim stream4 As New FileStream(fstring3, FileMode.Open, FileAccess.ReadWrite)
+                stream4.SetLength(stream4.Length + (getextlen2 + 3))
+                stream4.Seek(-(getextlen2 + 3), SeekOrigin.End)
+                Dim write4(CInt(getextlen2 + 3)) As Byte
+                If getextlen2 = 1 Then
+                    write4 = fast_readbyt1
+                ElseIf getextlen2 = 2 Then
+                    write4 = fast_readbyt2
+                ElseIf getextlen2 = 3 Then
+                    write4 = fast_readbyt3
+                ElseIf getextlen2 = 4 Then
+                    write4 = fast_readbyt4
+                ElseIf getextlen2 = 5 Then
+                    write4 = fast_readbyt5
+                ElseIf getextlen2 = 6 Then
+                    write4 = fast_readbyt6
+                ElseIf getextlen2 = 7 Then
+                    write4 = fast_readbyt7
+                ElseIf getextlen2 = 8 Then
+                    write4 = fast_readbyt8
+                ElseIf getextlen2 = 9 Then
+                    write4 = fast_readbyt9
+                Else
+                End If
+                stream4.Write(write4, 0, CInt(getextlen2 + 3))
+                stream4.Close()
             End If
-            stream4.Write(write4, 0, CInt(getextlen2 + 3))
-            stream4.Close()
 
             ProgressBar2.Value = 0
             ProgressBar2.Enabled = False

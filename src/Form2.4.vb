@@ -257,7 +257,7 @@ Partial Public Class Form2
         Dim count2 As Integer = 0
         For count1 = 0 To key_length - 1
             count2 += 3
-            keyftemp(count1) = Convert.ToInt64(for_keyf(count1)) + count1 + count2
+            keyftemp(count1) = (Convert.ToInt64(for_keyf(count1)) + count1 + count2) Mod 256
             count2 -= 1
         Next count1
         Dim ensec1 As New System.Text.ASCIIEncoding

@@ -13,6 +13,8 @@ Partial Public Class Form2
 #End Region
 
     Public Sub decrypt()
+        ' Trailers cut off the .xcon so far: 1 the extension, 2 the key as well.
+        Dim cut As Integer = 0
         Try
             bool_chk2 = True
             bool_des = True
@@ -97,6 +99,7 @@ Partial Public Class Form2
                 bool_des = False
                 Exit Sub
             End If
+            cut = 1
 
             fstream3 = New FileStream(fstring3, FileMode.Open, FileAccess.ReadWrite)
             fstream3.Seek(-8, SeekOrigin.End)
@@ -106,6 +109,7 @@ Partial Public Class Form2
                 fstream4.SetLength(0)
                 fstream3 = New FileStream(fstring3, FileMode.Open, FileAccess.ReadWrite)
                 fstream3.SetLength(fstream3.Length - 8)
+                cut = 2
                 flen2 = fstream3.Length
                 crypt2 = New System.Security.Cryptography.DESCryptoServiceProvider
                 crypt2.Key = keyg1
@@ -159,6 +163,7 @@ Partial Public Class Form2
                     fstream3.Seek(-8, SeekOrigin.End)
                     fstream3.Write(header, 0, 8)
                     fstream3.Close()
+                    cut = 1
                     fstream3 = New FileStream(fstring3, FileMode.Open, FileAccess.ReadWrite)
                     fstream3.SetLength(CLng(fstream3.Length + (getextlen + 1)))
                     fstream3.Seek(-(getextlen + 1), SeekOrigin.End)
@@ -185,6 +190,7 @@ Partial Public Class Form2
                     End If
                     fstream3.Write(loadme, 0, getextlen + 1)
                     fstream3.Close()
+                    cut = 0
                     fstream4.Close()
                     Me.Enabled = False
                     Me.WindowState = FormWindowState.Minimized
@@ -254,6 +260,7 @@ Partial Public Class Form2
                 End If
                 fstream3.Write(loadme, 0, getextlen + 1)
                 fstream3.Close()
+                cut = 0
                 fstream4.Close()
                 Me.WindowState = FormWindowState.Normal
                 Me.Show()
@@ -289,13 +296,15 @@ Partial Public Class Form2
         Catch ex As Exception
             bool21 = False
             MsgBox("Decryption Failed", MsgBoxStyle.Critical)
-            fstream3.Close()
-            If File.Exists(fstring3.ToString) Then
-                fstream3 = New FileStream(fstring3, FileMode.Open, FileAccess.ReadWrite)
-                fstream3.SetLength(fstream3.Length + 8)
-                fstream3.Seek(-8, SeekOrigin.End)
-                fstream3.Write(header, 0, 8)
-                fstream3.Close()
+            If fstream3 IsNot Nothing Then fstream3.Close()
+            If cut > 0 AndAlso File.Exists(fstring3.ToString) Then
+                If cut = 2 Then
+                    fstream3 = New FileStream(fstring3, FileMode.Open, FileAccess.ReadWrite)
+                    fstream3.SetLength(fstream3.Length + 8)
+                    fstream3.Seek(-8, SeekOrigin.End)
+                    fstream3.Write(header, 0, 8)
+                    fstream3.Close()
+                End If
                 fstream3 = New FileStream(fstring3, FileMode.Open, FileAccess.ReadWrite)
                 fstream3.SetLength(CLng(fstream3.Length + (getextlen + 1)))
                 fstream3.Seek(-(getextlen + 1), SeekOrigin.End)
@@ -328,8 +337,8 @@ Partial Public Class Form2
             Me.WindowState = FormWindowState.Normal
             Me.Show()
             Me.Focus()
-            fstream3.Close()
-            fstream4.Close()
+            If fstream3 IsNot Nothing Then fstream3.Close()
+            If fstream4 IsNot Nothing Then fstream4.Close()
             Panel4.Enabled = True
             If bool_chk = False Then
                 PictureBox7.Hide()

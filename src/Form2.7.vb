@@ -5,6 +5,8 @@ Partial Public Class Form2
     Inherits System.Windows.Forms.Form
 
     Public Sub aes_decrypt()
+        ' Trailers cut off the .xcon so far: 1 the extension, 2 the key as well.
+        Dim cut As Integer = 0
         Try
 
             bool_chk2 = True
@@ -97,6 +99,7 @@ Partial Public Class Form2
                 Exit Sub
 
             End If
+            cut = 1
 
             fstream3 = New FileStream(Me.fstring3, FileMode.Open, FileAccess.ReadWrite)
             fstream3.Seek(-16, SeekOrigin.End)
@@ -109,6 +112,7 @@ Partial Public Class Form2
 
                 fstream3 = New FileStream(Me.fstring3, FileMode.Open, FileAccess.ReadWrite)
                 fstream3.SetLength(fstream3.Length - 16)
+                cut = 2
 
                 Me.flen2 = fstream3.Length
 
@@ -182,6 +186,7 @@ Partial Public Class Form2
                     fstream3.Seek(-16, SeekOrigin.End)
                     fstream3.Write(header_aes, 0, 16)
                     fstream3.Close()
+                    cut = 1
 
                     fstream3 = New FileStream(Me.fstring3, FileMode.Open, FileAccess.ReadWrite)
                     fstream3.SetLength(fstream3.Length + (CDbl(Me.getextlen3) + 3))
@@ -213,6 +218,7 @@ Partial Public Class Form2
 
                     fstream3.Write(readbyte2, 0, Me.getextlen3 + 3)
                     fstream3.Close()
+                    cut = 0
 
                     fstream4.Close()
 
@@ -303,6 +309,7 @@ Partial Public Class Form2
 
                 fstream3.Write(readbyte7, 0, Me.getextlen3 + 3)
                 fstream3.Close()
+                cut = 0
 
                 fstream4.Close()
 
@@ -349,15 +356,17 @@ Partial Public Class Form2
             MsgBox("Decryption Failed", MsgBoxStyle.Critical)
             bool21 = False
 
-            fstream3.Close()
+            If fstream3 IsNot Nothing Then fstream3.Close()
 
-            If File.Exists(Me.fstring3.ToString) Then
+            If cut > 0 AndAlso File.Exists(Me.fstring3.ToString) Then
 
-                fstream3 = New FileStream(Me.fstring3, FileMode.Open, FileAccess.ReadWrite)
-                fstream3.SetLength(fstream3.Length + 16)
-                fstream3.Seek(-16, SeekOrigin.End)
-                fstream3.Write(header_aes, 0, 16)
-                fstream3.Close()
+                If cut = 2 Then
+                    fstream3 = New FileStream(Me.fstring3, FileMode.Open, FileAccess.ReadWrite)
+                    fstream3.SetLength(fstream3.Length + 16)
+                    fstream3.Seek(-16, SeekOrigin.End)
+                    fstream3.Write(header_aes, 0, 16)
+                    fstream3.Close()
+                End If
 
                 fstream3 = New FileStream(Me.fstring3, FileMode.Open, FileAccess.ReadWrite)
                 fstream3.SetLength(fstream3.Length + (CDbl(Me.getextlen3) + 3))
@@ -400,8 +409,8 @@ Partial Public Class Form2
             Me.Show()
             Me.Focus()
 
-            fstream3.Close()
-            fstream4.Close()
+            If fstream3 IsNot Nothing Then fstream3.Close()
+            If fstream4 IsNot Nothing Then fstream4.Close()
 
             Me.Panel4.Enabled = True
 

@@ -2,6 +2,8 @@ Partial Public Class Form2
     Inherits System.Windows.Forms.Form
 
     Sub tdes_decrypt()
+        ' Trailers cut off the .xcon so far: 1 the extension, 2 the key as well.
+        Dim cut As Integer = 0
         Try
 
             bool_chk2 = True
@@ -112,6 +114,7 @@ Partial Public Class Form2
                 Exit Sub
 
             End If
+            cut = 1
 
             fstream3 = New IO.FileStream(fstring3, IO.FileMode.Open, IO.FileAccess.ReadWrite)
             fstream3.Seek(-24, IO.SeekOrigin.End)
@@ -123,6 +126,7 @@ Partial Public Class Form2
                 fstream4.SetLength(0)
                 fstream3 = New IO.FileStream(fstring3, IO.FileMode.Open, IO.FileAccess.ReadWrite)
                 fstream3.SetLength(fstream3.Length - 24)
+                cut = 2
                 flen2 = fstream3.Length
                 crypt8 = New Security.Cryptography.TripleDESCryptoServiceProvider
                 crypt8.Key = keyg1_tdes
@@ -191,6 +195,7 @@ Partial Public Class Form2
                     fstream3.Seek(-24, IO.SeekOrigin.End)
                     fstream3.Write(header_tdes, 0, 24)
                     fstream3.Close()
+                    cut = 1
 
                     fstream3 = New IO.FileStream(fstring3, IO.FileMode.Open, IO.FileAccess.ReadWrite)
                     fstream3.SetLength(fstream3.Length + (getextlen5 + 3))
@@ -231,6 +236,7 @@ Partial Public Class Form2
                     End If
                     fstream3.Write(byte_chk1, 0, getextlen5 + 3)
                     fstream3.Close()
+                    cut = 0
 
                     fstream4.Close()
                     Me.Enabled = False
@@ -332,6 +338,7 @@ Partial Public Class Form2
                 End If
                 fstream3.Write(byte_chk1, 0, getextlen5 + 3)
                 fstream3.Close()
+                cut = 0
 
                 fstream4.Close()
                 Me.WindowState = FormWindowState.Normal
@@ -376,15 +383,17 @@ Partial Public Class Form2
             MsgBox("Decryption Failed", MsgBoxStyle.Critical)
             bool21 = False
 
-            fstream3.Close()
+            If fstream3 IsNot Nothing Then fstream3.Close()
 
-            If IO.File.Exists(fstring3.ToString()) = True Then
+            If cut > 0 AndAlso IO.File.Exists(fstring3.ToString()) = True Then
 
-                fstream3 = New IO.FileStream(fstring3, IO.FileMode.Open, IO.FileAccess.ReadWrite)
-                fstream3.SetLength(fstream3.Length + 24)
-                fstream3.Seek(-24, IO.SeekOrigin.End)
-                fstream3.Write(header_tdes, 0, 24)
-                fstream3.Close()
+                If cut = 2 Then
+                    fstream3 = New IO.FileStream(fstring3, IO.FileMode.Open, IO.FileAccess.ReadWrite)
+                    fstream3.SetLength(fstream3.Length + 24)
+                    fstream3.Seek(-24, IO.SeekOrigin.End)
+                    fstream3.Write(header_tdes, 0, 24)
+                    fstream3.Close()
+                End If
 
 
                 fstream3 = New IO.FileStream(fstring3, IO.FileMode.Open, IO.FileAccess.ReadWrite)
@@ -434,8 +443,8 @@ Partial Public Class Form2
             Me.WindowState = FormWindowState.Normal
             Me.Show()
             Me.Focus()
-            fstream3.Close()
-            fstream4.Close()
+            If fstream3 IsNot Nothing Then fstream3.Close()
+            If fstream4 IsNot Nothing Then fstream4.Close()
             Me.Panel4.Enabled = True
 
             If bool_chk = False Then

@@ -16,7 +16,7 @@ Partial Public Class Form2
         gg = 0
         For gg = 0 To for_keyf1.Length - 1
             sum_ascii = sum_ascii + 3
-            keyf12(gg) = CByte(Convert.ToInt64(for_keyf1(gg)) + (gg + sum_ascii))
+            keyf12(gg) = CByte((Convert.ToInt64(for_keyf1(gg)) + (gg + sum_ascii)) Mod 256)
             sum_ascii = sum_ascii - 1
         Next
         Dim byteConverter0 As New ASCIIEncoding()

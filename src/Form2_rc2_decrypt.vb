@@ -6,6 +6,8 @@ Partial Public Class Form2
     Inherits System.Windows.Forms.Form
 
     Sub rc2_decrypt()
+        ' Trailers cut off the .xcon so far: 1 the extension, 2 the key as well.
+        Dim cut As Integer = 0
         Try
             bool_chk2 = True
             bool_rc2 = True
@@ -100,6 +102,7 @@ Partial Public Class Form2
 
                 Exit Sub
             End If
+            cut = 1
 
             fstream3 = New FileStream(fstring3, FileMode.Open, FileAccess.ReadWrite)
             fstream3.Seek(-12, SeekOrigin.End)
@@ -111,6 +114,7 @@ Partial Public Class Form2
 
                 fstream3 = New FileStream(fstring3, FileMode.Open, FileAccess.ReadWrite)
                 fstream3.SetLength(fstream3.Length - 12)
+                cut = 2
                 flen2 = fstream3.Length
 
                 crypt6 = New RC2CryptoServiceProvider
@@ -182,6 +186,7 @@ Partial Public Class Form2
                     fstream3.Seek(-12, SeekOrigin.End)
                     fstream3.Write(header_rc2, 0, 12)
                     fstream3.Close()
+                    cut = 1
 
                     fstream3 = New FileStream(fstring3, FileMode.Open, FileAccess.ReadWrite)
                     fstream3.SetLength(fstream3.Length + (getextlen4 + 3))
@@ -210,6 +215,7 @@ Partial Public Class Form2
 
                     fstream3.Write(rc2_read_bytes, 0, getextlen4 + 3)
                     fstream3.Close()
+                    cut = 0
 
                     fstream4.Close()
 
@@ -295,6 +301,7 @@ Partial Public Class Form2
 
                 fstream3.Write(rc2_read_bytes, 0, getextlen4 + 3)
                 fstream3.Close()
+                cut = 0
 
                 fstream4.Close()
 
@@ -342,14 +349,16 @@ Partial Public Class Form2
         Catch ex As Exception
             MsgBox("Decryption Failed", MsgBoxStyle.Critical)
             bool21 = False
-            fstream3.Close()
+            If fstream3 IsNot Nothing Then fstream3.Close()
 
-            If File.Exists(fstring3.ToString) Then
-                fstream3 = New FileStream(fstring3, FileMode.Open, FileAccess.ReadWrite)
-                fstream3.SetLength(fstream3.Length + 12)
-                fstream3.Seek(-12, SeekOrigin.End)
-                fstream3.Write(header_rc2, 0, 12)
-                fstream3.Close()
+            If cut > 0 AndAlso File.Exists(fstring3.ToString) Then
+                If cut = 2 Then
+                    fstream3 = New FileStream(fstring3, FileMode.Open, FileAccess.ReadWrite)
+                    fstream3.SetLength(fstream3.Length + 12)
+                    fstream3.Seek(-12, SeekOrigin.End)
+                    fstream3.Write(header_rc2, 0, 12)
+                    fstream3.Close()
+                End If
 
                 fstream3 = New FileStream(fstring3, FileMode.Open, FileAccess.ReadWrite)
                 fstream3.SetLength(fstream3.Length + (getextlen4 + 3))
@@ -388,8 +397,8 @@ Partial Public Class Form2
             Me.Show()
             Me.Focus()
 
-            fstream3.Close()
-            fstream4.Close()
+            If fstream3 IsNot Nothing Then fstream3.Close()
+            If fstream4 IsNot Nothing Then fstream4.Close()
 
             Panel4.Enabled = True
 

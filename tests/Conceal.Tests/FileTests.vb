@@ -63,6 +63,24 @@ Public Class FileTests
                  Decrypt(xcon, Path.Combine(dir, "back"), "password1")
                  Assert.Equal(data, File.ReadAllBytes(Path.Combine(dir, "back.txt")))
                  Assert.True(File.Exists(Path.Combine(dir, "report.txt")))
+
+                 ' Decrypting onto an existing file fails: the .xcon stays whole and the output stays as .part.
+                 Decrypt(xcon, Path.Combine(dir, "back"), "password1")
+                 Assert.Contains("Decryption Failed", ShownText())
+                 Assert.Equal(sealed, File.ReadAllBytes(xcon))
+                 Assert.Equal(data, File.ReadAllBytes(Path.Combine(dir, "back.part")))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Sub A_long_passphrase_encrypts_and_decrypts()
+        Flow(Sub()
+                 Dim dir = TempDir()
+                 Dim data = Sample(dir, "notes.txt", 100)
+                 Dim passphrase = "the quick brown fox jumps over the lazy dog and runs far away"
+                 Encrypt(Path.Combine(dir, "notes.txt"), Path.Combine(dir, "long"), passphrase)
+                 Decrypt(Path.Combine(dir, "long.xcon"), Path.Combine(dir, "back"), passphrase)
+                 Assert.Equal(data, File.ReadAllBytes(Path.Combine(dir, "back.txt")))
              End Sub)
     End Sub
 
@@ -81,9 +99,19 @@ Public Class FileTests
                  Dim sealed = File.ReadAllBytes(xcon)
                  Assert.Equal(extension & "aXrXtX".Substring(option7 * 2 - 4, 1) & "#" & extension.Length, Text.Encoding.ASCII.GetString(sealed, sealed.Length - extension.Length - 3, extension.Length + 3))
 
+                 ' An output that cannot be opened fails before anything is cut off the .xcon.
+                 Directory.CreateDirectory(Path.Combine(dir, "locked.part"))
+                 Decrypt(xcon, Path.Combine(dir, "locked"), "a longer password", pick:=True)
+                 Assert.Contains("Decryption Failed", ShownText())
+                 Assert.Equal(sealed, File.ReadAllBytes(xcon))
+
                  Decrypt(xcon, Path.Combine(dir, "back"), "a longer password", pick:=True)
                  Assert.Equal(data, File.ReadAllBytes(Path.Combine(dir, "back." & extension)))
                  Assert.Equal(sealed, File.ReadAllBytes(xcon))
+
+                 Decrypt(xcon, Path.Combine(dir, "back"), "a longer password", pick:=True)
+                 Assert.Equal(sealed, File.ReadAllBytes(xcon))
+                 Assert.Equal(data, File.ReadAllBytes(Path.Combine(dir, "back.part")))
              End Sub)
     End Sub
 
@@ -96,14 +124,27 @@ Public Class FileTests
                  Dim dir = TempDir()
                  Dim source = Path.Combine(dir, "photo.jpeg")
                  Dim data = Sample(dir, "photo.jpeg", 100000)
-                 Encrypt(source, Nothing, "pw")
+                 Encrypt(source, Nothing, "secret")
                  Dim xcon = Path.Combine(dir, "photo.xcon")
                  Assert.False(File.Exists(source), ShownText())
                  Assert.Equal("jpegf#4", File.ReadAllText(xcon).Substring(File.ReadAllText(xcon).Length - 7))
 
-                 Decrypt(xcon, Nothing, "pw")
+                 ' "secrey" gives the same key as "secret" but not the same check value.
+                 Dim sealed = File.ReadAllBytes(xcon)
+                 Decrypt(xcon, Nothing, "secrey")
+                 Assert.Contains("Invalid Password", ShownText())
+                 Assert.Equal(sealed, File.ReadAllBytes(xcon))
+
+                 Decrypt(xcon, Nothing, "secret")
                  Assert.False(File.Exists(xcon), ShownText())
                  Assert.Equal(data, File.ReadAllBytes(source))
+
+                 ' When a file of the original name has come back, the decrypted bytes stay in the .xcon, with nothing appended.
+                 Encrypt(source, Nothing, "secret")
+                 File.WriteAllText(source, "newer")
+                 Decrypt(xcon, Nothing, "secret")
+                 Assert.Equal(data, File.ReadAllBytes(xcon))
+                 Assert.Equal("newer", File.ReadAllText(source))
              End Sub)
     End Sub
 
