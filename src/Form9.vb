@@ -21,13 +21,13 @@ Public Class Form9
         Form2.substr1 = Nothing
         Form2.substr4 = Nothing
 
+        Dim fss As FileStream = Nothing
         Try
             With SaveFileDialog1
                 If SaveFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
 
                     Form2.fstring4 = SaveFileDialog1.FileName
 
-                    Dim fss As FileStream
                     If Form2.double_clicked2 = False Then
                         fss = New FileStream(Form2.drag_path2, FileMode.Open, FileAccess.Read)
                     Else
@@ -108,14 +108,8 @@ Public Class Form9
             End With
         Catch ex As Exception
             MsgBox("Error Reading Encrypted File", MsgBoxStyle.Critical)
-            Dim fss As FileStream
-            If Form2.double_clicked2 = False Then
-                fss = New FileStream(Form2.drag_path2, FileMode.Open, FileAccess.Read)
-            Else
-                fss = New FileStream(Form2.path2, FileMode.Open, FileAccess.Read)
-            End If
-            fss.Close()
-            fs.Close()
+            If fss IsNot Nothing Then fss.Close()
+            If fs IsNot Nothing Then fs.Close()
 
         End Try
         TextBox1.Enabled = False
@@ -124,10 +118,11 @@ Public Class Form9
 
     Private Sub Label3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label3.Click
 
+        Dim fss As FileStream = Nothing, fsss As FileStream = Nothing
         Try
             If Form2.double_clicked2 = False Then
 
-                Dim fss As New FileStream(Form2.drag_path2, FileMode.Open, FileAccess.Read)
+                fss = New FileStream(Form2.drag_path2, FileMode.Open, FileAccess.Read)
                 Dim prefix(3) As Byte
                 fss.Seek(-3, SeekOrigin.End)
                 fss.Read(prefix, 0, 3)
@@ -198,7 +193,7 @@ Public Class Form9
                 End If
             ElseIf Form2.double_clicked2 = True Then
 
-                Dim fsss As New FileStream(Form2.path2, FileMode.Open, FileAccess.Read)
+                fsss = New FileStream(Form2.path2, FileMode.Open, FileAccess.Read)
                 Dim prefix(3) As Byte
                 fsss.Seek(-3, SeekOrigin.End)
                 fsss.Read(prefix, 0, 3)
@@ -273,13 +268,8 @@ Public Class Form9
 
         Catch ex As Exception
             MsgBox(ex.ToString)
-            Dim fss As FileStream
-            If Form2.double_clicked2 = False Then
-                fss = New FileStream(Form2.drag_path2, FileMode.Open, FileAccess.Read)
-            Else
-                fss = New FileStream(Form2.path2, FileMode.Open, FileAccess.Read)
-            End If
-            fss.Close()
+            If fss IsNot Nothing Then fss.Close()
+            If fsss IsNot Nothing Then fsss.Close()
 
 
         End Try
@@ -325,23 +315,28 @@ Public Class Form9
             If OpenFileDialog2.ShowDialog = Windows.Forms.DialogResult.OK Then
 
                 loc_form9 = OpenFileDialog2.FileName
-                Dim fs As FileStream
-                fs = New FileStream(loc_form9, FileMode.Open, FileAccess.Read)
+                Dim fs As FileStream = Nothing
+                Try
+                    fs = New FileStream(loc_form9, FileMode.Open, FileAccess.Read)
 
-                Dim key() As Byte = System.Text.UnicodeEncoding.ASCII.GetBytes("cipher07swordfishtriple7")
-                Dim IV() As Byte = System.Text.UnicodeEncoding.ASCII.GetBytes("cipher07")
-                Dim tdes2 As New TripleDESCryptoServiceProvider
-                tdes2.Key = key
-                tdes2.IV = IV
-                Dim cstream As New CryptoStream(fs, tdes2.CreateDecryptor, CryptoStreamMode.Read)
-                Dim str_read As New StreamReader(cstream)
+                    Dim key() As Byte = System.Text.UnicodeEncoding.ASCII.GetBytes("cipher07swordfishtriple7")
+                    Dim IV() As Byte = System.Text.UnicodeEncoding.ASCII.GetBytes("cipher07")
+                    Dim tdes2 As New TripleDESCryptoServiceProvider
+                    tdes2.Key = key
+                    tdes2.IV = IV
+                    Dim cstream As New CryptoStream(fs, tdes2.CreateDecryptor, CryptoStreamMode.Read)
+                    Dim str_read As New StreamReader(cstream)
 
-                byt_read = str_read.ReadToEnd()
+                    byt_read = str_read.ReadToEnd()
 
-                TextBox2.Text = byt_read.ToString
+                    TextBox2.Text = byt_read.ToString
 
-                cstream.Close()
-                fs.Close()
+                    cstream.Close()
+                    fs.Close()
+                Catch ex As Exception
+                    MsgBox(ex.ToString)
+                    If fs IsNot Nothing Then fs.Close()
+                End Try
 
             End If
 

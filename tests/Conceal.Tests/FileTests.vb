@@ -181,9 +181,33 @@ Public Class FileTests
     End Sub
 
     <Fact>
+    Sub An_xcon_removed_after_its_drop_is_reported_by_Form9()
+        Flow(Sub()
+                 Dim F = Forms()
+                 Dim xcon = Path.Combine(TempDir(), "gone.xcon")
+                 File.WriteAllText(xcon, "sealed bytes txt3")
+                 Drop(F.Form2.Panel4, xcon)
+                 File.Delete(xcon)
+                 Answers.Enqueue(Path.Combine(Path.GetDirectoryName(xcon), "back"))
+                 Raise(F.Form9.Button1)
+                 Assert.Contains("Error Reading Encrypted File", ShownText())
+                 F.Form9.TextBox1.Text = "back.txt"
+                 F.Form9.TextBox2.Text = "password1"
+                 Raise(F.Form9.Label3)
+                 Assert.Contains("FileNotFoundException", ShownText())
+             End Sub)
+    End Sub
+
+    <Fact>
     Sub Forgot_password_reads_the_xpwd_file_into_the_password_box()
         Flow(Sub()
                  Dim xpwd = Path.Combine(TempDir(), "key.xpwd")
+                 ' A file that is no password file is reported and leaves the box as it was.
+                 File.WriteAllText(xpwd, "not a password file")
+                 Answers.Enqueue(xpwd)
+                 Raise(Forms().Form9.PictureBox1)
+                 Assert.NotEqual("", ShownText())
+                 Assert.Equal("", Forms().Form9.TextBox2.Text)
                  Using tdes As New Security.Cryptography.TripleDESCryptoServiceProvider,
                        output As New FileStream(xpwd, FileMode.Create),
                        crypt As New Security.Cryptography.CryptoStream(output, tdes.CreateEncryptor(Text.Encoding.ASCII.GetBytes("cipher07swordfishtriple7"), Text.Encoding.ASCII.GetBytes("cipher07")), Security.Cryptography.CryptoStreamMode.Write)
