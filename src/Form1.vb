@@ -43,7 +43,6 @@ Public Class Form1
 
     Public Sub compuhash1(ByVal pass_hash As String)
         keyf = pass_hash.ToString()
-        MsgBox(keyf.ToString())
 
         Dim keystr(10000) As Byte
         Dim enc_enc As New ASCIIEncoding
@@ -66,7 +65,6 @@ Public Class Form1
 
     Public Sub compuhash2(ByVal pass_hash2 As String)
         keyf1 = pass_hash2.ToString()
-        MsgBox(keyf1.ToString())
 
         Dim keystr(10000) As Byte
         Dim enc_enc As New ASCIIEncoding
@@ -98,7 +96,7 @@ Public Class Form1
             Dim cryptstream As New CryptoStream(fstream, descry.CreateEncryptor(), CryptoStreamMode.Write)
 
             Dim str_data As String = RichTextBox1.Text
-            Dim bytedata() As Byte = System.Text.Encoding.ASCII.GetBytes(str_data)
+            Dim bytedata() As Byte = System.Text.Encoding.UTF8.GetBytes(str_data)
             cryptstream.Write(bytedata, 0, bytedata.Length)
             cryptstream.Close()
             fstream.Close()
@@ -168,7 +166,7 @@ Public Class Form1
             MsgBox(ex.ToString)
             MsgBox("Invalid Password", MsgBoxStyle.Critical)
             Form2.Enabled = True
-            readstream.Close()
+            If readstream IsNot Nothing Then readstream.Close()
 
         End Try
 
@@ -317,7 +315,7 @@ Public Class Form1
     End Sub
 
     Private Sub Form1_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles MyBase.DragEnter
-        e.Effect = DragDropEffects.Move
+        If e.Data.GetDataPresent(DataFormats.FileDrop) Then e.Effect = DragDropEffects.Move
         flag_drag = 1
     End Sub
 

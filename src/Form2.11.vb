@@ -429,7 +429,8 @@ Partial Public Class Form2
     End Sub
 
     Private Sub Panel4_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Panel4.DragEnter
-        e.Effect = DragDropEffects.Move
+        ' Only a list of files can be dropped here; Panel4_DragDrop reads the first of them.
+        If e.Data.GetDataPresent(DataFormats.FileDrop) Then e.Effect = DragDropEffects.Move
 
     End Sub
 

@@ -176,6 +176,11 @@ Public Class FileTests
                  Next
                  Drop(F.Form2.Panel4, Path.Combine(Path.GetTempPath(), "plain.txt"))
                  Assert.Equal("Invalid file" & vbNewLine & "Cannot Decrypt", F.Form2.Label8.Text)
+                 ' Dragged text is no file: the decrypt panel and the text panel take no drop of it.
+                 Dim text As New DragEventArgs(New DataObject(DataFormats.Text, "words"), 0, 0, 0, DragDropEffects.Move, DragDropEffects.None)
+                 Raise(F.Form2.Panel4, "OnDragEnter", text)
+                 Raise(F.Form1, "OnDragEnter", text)
+                 Assert.Equal(DragDropEffects.None, text.Effect)
                  Assert.DoesNotContain(Application.OpenForms.Cast(Of Form)(), Function(open) open.Visible AndAlso (TypeOf open Is Conceal.Form8 OrElse TypeOf open Is Conceal.Form9))
              End Sub)
     End Sub

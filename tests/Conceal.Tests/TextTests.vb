@@ -27,9 +27,10 @@ Public Class TextTests
                  F.Form5.TextBox1.Text = "pass"
                  Raise(F.Form5.Button1)
                  Assert.Equal("meet at noon", F.Form1.RichTextBox1.Text)
+                 Assert.DoesNotContain("pass", Shown)
 
-                 ' A shorter text encrypted over the same file replaces it whole.
-                 F.Form1.RichTextBox1.Text = "short"
+                 ' A shorter text encrypted over the same file replaces it whole, accents and all.
+                 F.Form1.RichTextBox1.Text = "café"
                  Raise(F.Form1.Button1)
                  F.Form4.TextBox1.Text = "pass"
                  Answers.Enqueue(Path.Combine(dir, "notes"))
@@ -38,7 +39,7 @@ Public Class TextTests
                  Raise(F.Form1.Button2)
                  F.Form5.TextBox1.Text = "pass"
                  Raise(F.Form5.Button1)
-                 Assert.Equal("short", F.Form1.RichTextBox1.Text)
+                 Assert.Equal("café", F.Form1.RichTextBox1.Text)
              End Sub)
     End Sub
 
