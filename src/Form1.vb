@@ -184,7 +184,7 @@ Public Class Form1
 
     Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Try
-            If proc1 IsNot Nothing AndAlso proc1.ProcessName.ToString() = "Encryption.exe" Then
+            If proc1 IsNot Nothing AndAlso proc1.ProcessName.ToString() = "Encryption" Then
                 proc1.Kill()
             End If
 

@@ -13,7 +13,7 @@ Partial Public Class Form2
         ps = Process.GetProcesses()
         For i = 0 To ps.Length - 1
             pName = ps(i)
-            If pName.ProcessName.ToString = "Encryption.exe" Then
+            If pName.ProcessName.ToString = "Encryption" Then
                 pName.Kill()
 
             End If

@@ -264,7 +264,7 @@ Partial Public Class Form2
         Dim i As Integer
         For i = 0 To processlist.Length - 1
             proc = processlist(i)
-            If proc.ProcessName.ToString() = "Encryption.exe" Then
+            If proc.ProcessName.ToString() = "Encryption" Then
                 proc.Kill()
             Else
             End If

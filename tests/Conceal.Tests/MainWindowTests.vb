@@ -30,6 +30,10 @@ Public Class MainWindowTests
     Sub Quitting_after_the_text_panel_was_shown_closes_every_window_without_a_late_message()
         Flow(Sub()
                  Dim F = Forms()
+                 ' A running helper process named Encryption is ended with the program.
+                 Dim helper = Path.Combine(TempDir(), "Encryption")
+                 File.Copy("/bin/sleep", helper)
+                 Dim running = Process.Start(helper, "60")
                  F.Form2.Show()
                  Raise(F.Form2.Button10, "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, 5, 5, 0))
                  Assert.True(F.Form1.Visible)
@@ -38,6 +42,7 @@ Public Class MainWindowTests
                  Assert.False(IsOpen(GetType(Conceal.Form2)))
                  Assert.False(IsOpen(GetType(Conceal.Form1)))
                  Assert.Equal("Quit Conceal ?", ShownText().Trim())
+                 Assert.True(running.WaitForExit(5000))
              End Sub)
     End Sub
 
