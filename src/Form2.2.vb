@@ -132,7 +132,7 @@ Partial Public Class Form2
 
 
 
-            If (Me.ProgressBar1.Value = 100) Then
+            If (Me.ProgressBar1.Value = 100 Or flen1 = 0) Then
                 dotnetwatch2.Stop()
                 Me.Enabled = False
                 WindowState = FormWindowState.Minimized
@@ -215,7 +215,7 @@ Partial Public Class Form2
             Me.ProgressBar1.Enabled = False
             Me.Label1.Text = ""
             Me.Label12.Text = ""
-            Kill(fstring2)
+            If File.Exists(fstring2) Then Kill(fstring2)
             bool_chk = False
         Catch ex As NotSupportedException
             MsgBox("Invalid Destination Path", MsgBoxStyle.Critical)
@@ -234,7 +234,7 @@ Partial Public Class Form2
             Me.ProgressBar1.Enabled = False
             Me.Label1.Text = ""
             Me.Label12.Text = ""
-            Kill(fstring2)
+            If File.Exists(fstring2) Then Kill(fstring2)
             bool_chk = False
         Catch ex As System.IO.IOException
             MsgBox("Access Denied" + ControlChars.NewLine + "Encryption Aborted !")

@@ -99,7 +99,7 @@ Partial Public Class Form2
 
             Loop
 
-            If ProgressBar1.Value = 100 Then
+            If ProgressBar1.Value = 100 Or flen1 = 0 Then
                 stopwatch2.Stop()
                 Me.Enabled = False
                 Me.WindowState = FormWindowState.Minimized
@@ -199,7 +199,7 @@ Partial Public Class Form2
             Me.Label1.Text = ""
             Me.Label12.Text = ""
 
-            Microsoft.VisualBasic.FileSystem.Kill(fstring2)
+            If File.Exists(fstring2) Then Microsoft.VisualBasic.FileSystem.Kill(fstring2)
             bool_chk = False
         Catch invalidPath As NotSupportedException
             MsgBox("Invalid Destination Path", MsgBoxStyle.Critical)
@@ -220,7 +220,7 @@ Partial Public Class Form2
             Me.Label1.Text = ""
             Me.Label12.Text = ""
 
-            Microsoft.VisualBasic.FileSystem.Kill(fstring2)
+            If File.Exists(fstring2) Then Microsoft.VisualBasic.FileSystem.Kill(fstring2)
             bool_chk = False
         Catch ex3 As System.IO.IOException 'In case of access denied error or in general
             'case Access Denied Error
@@ -380,7 +380,7 @@ Partial Public Class Form2
 
             Loop
 
-            If ProgressBar1.Value = 100 Then
+            If ProgressBar1.Value = 100 Or flen1 = 0 Then
                 stopwatch2.Stop()
                 Me.Enabled = False
                 Me.WindowState = FormWindowState.Minimized
@@ -479,7 +479,7 @@ Partial Public Class Form2
             Me.ProgressBar1.Enabled = False
             Me.Label1.Text = ""
             Me.Label12.Text = ""
-            Microsoft.VisualBasic.FileSystem.Kill(fstring2)
+            If File.Exists(fstring2) Then Microsoft.VisualBasic.FileSystem.Kill(fstring2)
             bool_chk = False
         Catch invalidPath As NotSupportedException
             MsgBox("Invalid Destination Path", MsgBoxStyle.Critical)
@@ -500,7 +500,7 @@ Partial Public Class Form2
             Me.Label1.Text = ""
             Me.Label12.Text = ""
 
-            Microsoft.VisualBasic.FileSystem.Kill(fstring2)
+            If File.Exists(fstring2) Then Microsoft.VisualBasic.FileSystem.Kill(fstring2)
             bool_chk = False
         Catch ex3 As System.IO.IOException 'In case of access denied error 'or in general
             MsgBox("Access Denied" & vbNewLine & "Encryption Aborted !", MsgBoxStyle.OkOnly)

@@ -66,7 +66,7 @@ Partial Public Class Form2
                     End If
                 End If
             End While
-            If ProgressBar1.Value = 100 Then
+            If ProgressBar1.Value = 100 Or flen1 = 0 Then
                 claptime7.Stop()
                 Me.Enabled = False
                 Me.WindowState = FormWindowState.Minimized
@@ -141,7 +141,7 @@ Partial Public Class Form2
             ProgressBar1.Enabled = False
             Me.Label1.Text = ""
             Me.Label12.Text = ""
-            Kill(fstring2)
+            If IO.File.Exists(fstring2) Then Kill(fstring2)
             bool_chk = False
         Catch NS1 As NotSupportedException
             MsgBox("Invalid Destination Path", MsgBoxStyle.Critical)
@@ -163,7 +163,7 @@ Partial Public Class Form2
             Me.Label12.Text = ""
             PictureBox7.Hide()
             PictureBox7.Enabled = False
-            Kill(fstring2)
+            If IO.File.Exists(fstring2) Then Kill(fstring2)
             bool_chk = False
         Catch IO1 As System.IO.IOException
             MsgBox(IO1.ToString, MsgBoxStyle.OkOnly)

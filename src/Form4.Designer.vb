@@ -75,7 +75,7 @@ Partial Class Form4
         '
         Me.SaveFileDialog1.AddExtension = False
         Me.SaveFileDialog1.DefaultExt = "wxx"
-        Me.SaveFileDialog1.Filter = """wxx files|*.wxx"""
+        Me.SaveFileDialog1.Filter = "wxx files|*.wxx"
         Me.SaveFileDialog1.SupportMultiDottedExtensions = True
         Me.SaveFileDialog1.ValidateNames = False
         '

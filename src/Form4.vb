@@ -8,7 +8,8 @@ Public Class Form4
             MsgBox("Enter a password", MsgBoxStyle.Information)
             TextBox1.Focus()
         ElseIf SaveFileDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-            Dim tmp As String = SaveFileDialog1.FileName + ".wxx"
+            Dim tmp As String = SaveFileDialog1.FileName
+            If Not tmp.EndsWith(".wxx") Then tmp = tmp + ".wxx"
             ' The length is taken after ".wxx" is appended, so f_ln includes those four
             ' characters.
             Form1.f_ln = tmp.Length

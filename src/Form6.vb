@@ -113,11 +113,10 @@ Partial Public Class Form6
 
             cryptf_s.Close()
             fstream.Close()
-            thr.Abort()
 
 
         Catch ex As Exception
-
+            MsgBox(ex.ToString)
         End Try
     End Sub
 

@@ -34,4 +34,19 @@ Public Class FolderTests
                  Assert.DoesNotContain("Exception", ShownText())
              End Sub)
     End Sub
+
+    <Fact>
+    Sub Packing_a_folder_that_has_gone_is_reported()
+        Flow(Sub()
+                 Dim F = Forms()
+                 Dim source = TempDir()
+                 Directory.SetCurrentDirectory(TempDir())
+                 Answers.Enqueue(source)
+                 Raise(F.Form6.Button1)
+                 Directory.Delete(source)
+                 Raise(F.Form6.Button2)
+                 WaitWorkers(F.Form6)
+                 Assert.Contains("DirectoryNotFoundException", ShownText())
+             End Sub)
+    End Sub
 End Class
