@@ -34,8 +34,8 @@ Partial Public Class Form2
         Form6.Show()
         flag_mouseleft = False
 
-        ' flag_f2 pins Form6 open. When it is set, hovering only repositions Form1 and does not
-        ' fade Form6 in.
+        ' flag_f2 pins Form6 open. When it is set, hovering only holds Form6 at 0.9 in its place and
+        ' does not fade it in again.
         If flag_f2 = False Then
             Form6.Visible = True
             Form6.StartPosition = FormStartPosition.Manual
@@ -52,10 +52,9 @@ Partial Public Class Form2
             Loop
 
         Else
-            Form1.Opacity = 0.9
-            Form1.StartPosition = FormStartPosition.Manual
-            ' This uses an overlap of 23 px, where the other placements of Form1 use 59 px.
-            Form1.Location = New Drawing.Point(Me.Location.X - Form1.Width + 23, Me.Location.Y + Me.Panel1.Height + 5)
+            Form6.Opacity = 0.9
+            Form6.StartPosition = FormStartPosition.Manual
+            Form6.Location = New Drawing.Point(Me.Location.X + Me.Width - 80, Me.Location.Y + Me.Panel1.Height + 5)
 
         End If
 

@@ -40,6 +40,7 @@ Partial Public Class Form2
             Button7.Enabled = True
             Button8.Enabled = True
             CheckBox4.Enabled = True
+            Panel4.Enabled = True
             Exit Sub
         End If
         If (substr5 = "xcon") Then
@@ -161,6 +162,7 @@ Partial Public Class Form2
             End If
         Else
             MsgBox("Invaild File", MsgBoxStyle.Critical)
+            Panel4.Enabled = True
         End If
     End Sub
 End Class
