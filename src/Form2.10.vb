@@ -120,7 +120,7 @@ Partial Public Class Form2
                 Dim salty As String = ""
                 ProgressBar2.Enabled = True
                 For x2 = 0 To 7
-                    Dim byt As Integer = (Convert.ToInt32(passwrd_read(x2)) - Convert.ToInt32(keyf1(x2 Mod keyf1.Length)))
+                    Dim byt As Integer = (Convert.ToInt32(passwrd_read(x2)) - Convert.ToInt32(keyf1(x2 Mod keyf1.Length))) And 255
                     salty = salty & Convert.ToChar(byt)
                 Next
                 Dim salt2 As String = "garnotro"

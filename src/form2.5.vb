@@ -112,7 +112,7 @@ Partial Public Class Form2
             key_magic = New Byte(7) {}
             i = 0
             Do While i < 8
-                key_magic(i) = Convert.ToInt32(Convert.ToInt32(magic_n(i)) + Convert.ToInt32(keyf(i Mod keyf.Length)))
+                key_magic(i) = Convert.ToInt32(Convert.ToInt32(magic_n(i)) + Convert.ToInt32(keyf(i Mod keyf.Length))) Mod 256
                 i = i + 1
             Loop
             infile.Write(key_magic, 0, key_magic.Length)

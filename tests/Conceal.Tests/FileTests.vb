@@ -124,25 +124,25 @@ Public Class FileTests
                  Dim dir = TempDir()
                  Dim source = Path.Combine(dir, "photo.jpeg")
                  Dim data = Sample(dir, "photo.jpeg", 100000)
-                 Encrypt(source, Nothing, "secret")
+                 Encrypt(source, Nothing, "secrét")
                  Dim xcon = Path.Combine(dir, "photo.xcon")
                  Assert.False(File.Exists(source), ShownText())
                  Assert.Equal("jpegf#4", File.ReadAllText(xcon).Substring(File.ReadAllText(xcon).Length - 7))
 
-                 ' "secrey" gives the same key as "secret" but not the same check value.
+                 ' "secrèt" gives the same key as "secrét" but not the same check value; both are more than ASCII.
                  Dim sealed = File.ReadAllBytes(xcon)
-                 Decrypt(xcon, Nothing, "secrey")
+                 Decrypt(xcon, Nothing, "secrèt")
                  Assert.Contains("Invalid Password", ShownText())
                  Assert.Equal(sealed, File.ReadAllBytes(xcon))
 
-                 Decrypt(xcon, Nothing, "secret")
+                 Decrypt(xcon, Nothing, "secrét")
                  Assert.False(File.Exists(xcon), ShownText())
                  Assert.Equal(data, File.ReadAllBytes(source))
 
                  ' When a file of the original name has come back, the decrypted bytes stay in the .xcon, with nothing appended.
-                 Encrypt(source, Nothing, "secret")
+                 Encrypt(source, Nothing, "secrét")
                  File.WriteAllText(source, "newer")
-                 Decrypt(xcon, Nothing, "secret")
+                 Decrypt(xcon, Nothing, "secrét")
                  Assert.Equal(data, File.ReadAllBytes(xcon))
                  Assert.Equal("newer", File.ReadAllText(source))
              End Sub)
