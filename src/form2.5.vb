@@ -266,6 +266,7 @@ Partial Public Class Form2
             proc = processlist(i)
             If proc.ProcessName.ToString() = "Encryption" Then
                 proc.Kill()
+                proc.WaitForExit()
             Else
             End If
         Next
