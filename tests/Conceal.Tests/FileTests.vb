@@ -120,6 +120,7 @@ Public Class FileTests
         Flow(Sub()
                  Dim F = Forms()
                  F.Form2.Show()
+                 PumpMessages = True
                  F.Form7.CheckBox1.Checked = True
                  Dim dir = TempDir()
                  Dim source = Path.Combine(dir, "photo.jpeg")
@@ -129,18 +130,30 @@ Public Class FileTests
                  Assert.False(File.Exists(source), ShownText())
                  Assert.Equal("jpegf#4", File.ReadAllText(xcon).Substring(File.ReadAllText(xcon).Length - 7))
 
-                 ' "secrèt" gives the same key as "secrét" but not the same check value; both are more than ASCII.
+                 Decrypt(xcon, Nothing, "secrét")
+                 Assert.False(File.Exists(xcon), ShownText())
+                 Assert.Equal(data, File.ReadAllBytes(source))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Sub Fast_decryption_that_fails_appends_nothing()
+        Flow(Sub()
+                 Dim F = Forms()
+                 F.Form7.CheckBox1.Checked = True
+                 Dim dir = TempDir()
+                 Dim source = Path.Combine(dir, "photo.jpeg")
+                 Dim data = Sample(dir, "photo.jpeg", 10000)
+                 Encrypt(source, Nothing, "secrét")
+                 Dim xcon = Path.Combine(dir, "photo.xcon")
+
+                 ' "secrèt" gives the same key as "secrét" but not the same check value.
                  Dim sealed = File.ReadAllBytes(xcon)
                  Decrypt(xcon, Nothing, "secrèt")
                  Assert.Contains("Invalid Password", ShownText())
                  Assert.Equal(sealed, File.ReadAllBytes(xcon))
 
-                 Decrypt(xcon, Nothing, "secrét")
-                 Assert.False(File.Exists(xcon), ShownText())
-                 Assert.Equal(data, File.ReadAllBytes(source))
-
-                 ' When a file of the original name has come back, the decrypted bytes stay in the .xcon, with nothing appended.
-                 Encrypt(source, Nothing, "secrét")
+                 ' When a file of the original name has come back, the decrypted bytes stay in the .xcon.
                  File.WriteAllText(source, "newer")
                  Decrypt(xcon, Nothing, "secrét")
                  Assert.Equal(data, File.ReadAllBytes(xcon))

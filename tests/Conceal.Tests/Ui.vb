@@ -13,6 +13,8 @@ Module Ui
     Public ReadOnly Answers As New ConcurrentQueue(Of String)
     Public ReadOnly Shown As New List(Of String)
     Public SayYes As Boolean
+    ''' <summary>Set by a flow that shows the main window to run its jobs with the program's message loop.</summary>
+    Public PumpMessages As Boolean
     Private ReadOnly Answered As New Dictionary(Of Form, DateTime)
     Private ReadOnly Hidden As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
 
@@ -51,6 +53,7 @@ Module Ui
         finished = True
         closer.Join()
         SayYes = False
+        PumpMessages = False
         Answered.Clear()
         Dim leftover As String = Nothing
         While Answers.TryDequeue(leftover) : End While
@@ -104,14 +107,15 @@ Module Ui
     End Sub
 
     ''' <summary>Waits until every worker thread of owner has ended. Messages are pumped meanwhile, as
-    ''' the program's loop would, only while owner is on screen: the workers set this thread's
-    ''' controls directly, which Mono's painting survives only when they do so a few times.</summary>
+    ''' the program's loop would, only in a flow that asks for it and while owner is on screen: the
+    ''' workers set this thread's controls and show their own message boxes, which Mono's painting
+    ''' survives only when they do so a few times.</summary>
     Sub WaitWorkers(ByVal owner As Object)
         For Each fi In owner.GetType().GetFields(Hidden).Where(Function(field) field.FieldType Is GetType(Thread))
             Dim worker = CType(fi.GetValue(owner), Thread)
             Dim until = DateTime.Now.AddSeconds(60)
             While worker IsNot Nothing AndAlso worker.IsAlive AndAlso DateTime.Now < until
-                If CType(owner, Form).Visible Then Application.DoEvents()
+                If PumpMessages AndAlso CType(owner, Form).Visible Then Application.DoEvents()
                 Thread.Sleep(10)
             End While
             If worker IsNot Nothing AndAlso worker.IsAlive Then Throw New TimeoutException(fi.Name & " still running")
