@@ -334,7 +334,7 @@ Partial Public Class Form2
         End With
 
     End Sub
-    Public Sub partext(ByVal strstr As String)
+    Public Sub set_part_path(ByVal strstr As String)
     fstring4 = Nothing
     fstring4 = strstr.ToString
 

@@ -5,7 +5,7 @@ Imports System.Threading
 Partial Public Class Form2
     Inherits System.Windows.Forms.Form
 
-    Public Sub func2(ByVal for_keyf1 As String)
+    Public Sub start_decrypt(ByVal for_keyf1 As String)
 
         Panel4.Enabled = False
         Dim lop1 As Integer = 0, sum_ascii As Integer = 0

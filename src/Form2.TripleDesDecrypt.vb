@@ -480,10 +480,10 @@ Partial Public Class Form2
         End Try
     End Sub
 
-    Sub getpath2(ByVal str2 As String)
+    Sub set_new_path2(ByVal str2 As String)
         new_string2 = str2.ToString
     End Sub
-    Sub check2(ByVal bool_check2 As Boolean)
+    Sub set_delete_encrypted(ByVal bool_check2 As Boolean)
         bool21 = bool_check2
     End Sub
 

@@ -232,15 +232,15 @@ Partial Public Class Form2
 
 #End Region
 
-    Sub getpath(ByVal str As String)
+    Sub set_new_path(ByVal str As String)
         new_path = str.ToString
     End Sub
 
-    Sub check(ByVal bool_check As Boolean)
+    Sub set_delete_source(ByVal bool_check As Boolean)
         bool1 = bool_check
     End Sub
 
-    Sub func1(ByVal for_keyf As String)
+    Sub start_encrypt(ByVal for_keyf As String)
         Me.Label7.Text = ""
         Me.Panel3.Enabled = False
         keyf = for_keyf.ToString

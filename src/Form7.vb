@@ -1,5 +1,5 @@
 Public Class Form7
-    ' Encryption options. Form2.func1 reads the boxes in order: Fast Encrypt, AES (Rijndael),
+    ' Encryption options. Form2.start_encrypt reads the boxes in order: Fast Encrypt, AES (Rijndael),
     ' RC2, TripleDES; with none checked the file is encrypted with DES.
 
     Private Sub Form7_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

@@ -1,6 +1,6 @@
 Public Class Form8
     ' The encryption dialog, the twin of Form9: it hands Form2 the password, the destination and
-    ' the delete option, then starts Form2.func1.
+    ' the delete option, then starts Form2.start_encrypt.
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         If SaveFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
@@ -22,14 +22,14 @@ Public Class Form8
             TextBox1.Focus()
         Else
             Form2.fstring2 = TextBox2.Text & ".part"
-            Form2.getpath(TextBox2.Text & ".xcon")
-            Form2.check(CheckBox1.Checked)
+            Form2.set_new_path(TextBox2.Text & ".xcon")
+            Form2.set_delete_source(CheckBox1.Checked)
             Form2.Show()
             Form2.WindowState = FormWindowState.Normal
             Form2.Focus()
             Form2.Enabled = True
             Form1.Enabled = True
-            Form2.func1(TextBox1.Text)
+            Form2.start_encrypt(TextBox1.Text)
             Me.Close()
         End If
     End Sub

@@ -93,13 +93,13 @@ Public Class Form9
                     TextBox1.Text = SaveFileDialog1.FileName & "." & fstring
 
                     final_string2 = TextBox1.Text
-                    Form2.getpath2(final_string2.ToString())
+                    Form2.set_new_path2(final_string2.ToString())
 
 
                     Form2.fstring4 = SaveFileDialog1.FileName & ".part"
                     Dim strc As String = Nothing
                     strc = Form2.fstring4
-                    Form2.partext(strc.ToString)
+                    Form2.set_part_path(strc.ToString)
                     TextBox2.Focus()
 
                 End If
@@ -161,7 +161,7 @@ Public Class Form9
 
                         Form2.Show()
                         Form2.Focus()
-                        Form2.func2(TextBox2.Text)
+                        Form2.start_decrypt(TextBox2.Text)
                         Me.Close()
                     End If
 
@@ -186,8 +186,8 @@ Public Class Form9
                         Form2.Enabled = True
                         Form1.Enabled = True
                         bool2 = CheckBox1.Checked
-                        Form2.check2(bool2)
-                        Form2.func2(TextBox2.Text)
+                        Form2.set_delete_encrypted(bool2)
+                        Form2.start_decrypt(TextBox2.Text)
                         Me.Close()
                     End If
                 End If
@@ -232,7 +232,7 @@ Public Class Form9
 
                         Form2.Show()
                         Form2.Focus()
-                        Form2.func2(TextBox2.Text)
+                        Form2.start_decrypt(TextBox2.Text)
                         Me.Close()
                     End If
 
@@ -256,8 +256,8 @@ Public Class Form9
                         Form2.Enabled = True
                         Form1.Enabled = True
                         bool2 = CheckBox1.Checked
-                        Form2.check2(bool2)
-                        Form2.func2(TextBox2.Text)
+                        Form2.set_delete_encrypted(bool2)
+                        Form2.start_decrypt(TextBox2.Text)
                         Me.Close()
                     End If
 

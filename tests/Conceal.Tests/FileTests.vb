@@ -1,4 +1,4 @@
-''' <summary>The main window's file jobs: Panel3 -> Form8 -> Form2.func1, Panel4 -> Form9 -> Form2.func2.</summary>
+''' <summary>The main window's file jobs: Panel3 -> Form8 -> Form2.start_encrypt, Panel4 -> Form9 -> Form2.start_decrypt.</summary>
 Public Class FileTests
 
     ''' <summary>Picks the file (double click, OpenFileDialog3) or drops it on Panel3, then fills Form8.</summary>
