@@ -103,11 +103,11 @@ Partial Public Class Form2
 
     Private Sub PictureBox7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox7.Click
         Try
-            If bool_chk = True Then
+            If encrypting = True Then
                 ' If encryption is running, it is offered for abort first; answering No falls
                 ' through to the decryption check below.
                 If MessageBox.Show(" Abort Encryption ?", Convert.ToString("Conceal"), MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly) = Windows.Forms.DialogResult.Yes Then
-                    If bool_chk2 = False Then
+                    If decrypting = False Then
                         PictureBox2.Show()
                         PictureBox7.Hide()
                         PictureBox7.Enabled = False
@@ -187,11 +187,11 @@ Partial Public Class Form2
                         MsgBox("Encryption Aborted", MsgBoxStyle.Critical)
                     End If
 
-                ElseIf bool_chk2 = True Then
+                ElseIf decrypting = True Then
                     If MessageBox.Show(" Abort Decryption ?", Convert.ToString("Conceal"), MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly) = Windows.Forms.DialogResult.Yes Then
-                        ' bool_chk is always true inside this branch, so the Else path always
+                        ' encrypting is always true inside this branch, so the Else path always
                         ' runs.
-                        If bool_chk = False Then
+                        If encrypting = False Then
                             PictureBox2.Show()
                             PictureBox7.Hide()
                             PictureBox7.Enabled = False
@@ -227,9 +227,9 @@ Partial Public Class Form2
                     End If
                 End If
 
-            ElseIf bool_chk2 = True Then
+            ElseIf decrypting = True Then
                 If MessageBox.Show(" Abort Decryption ?", Convert.ToString("Conceal"), MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly) = Windows.Forms.DialogResult.Yes Then
-                    If bool_chk = False Then
+                    If encrypting = False Then
                         PictureBox2.Show()
                         PictureBox7.Hide()
                         PictureBox7.Enabled = False

@@ -9,7 +9,7 @@ Partial Public Class Form2
         Dim cut As Integer = 0
         Try
 
-            bool_chk2 = True
+            decrypting = True
             bool_aes = True
             Me.PictureBox2.Enabled = False
             Me.PictureBox2.Image = My.Resources.close_final_disable
@@ -93,7 +93,7 @@ Partial Public Class Form2
                 Me.Label9.Text = "Double Click"
                 Me.Label11.Text = "Or"
 
-                Me.bool_chk2 = False
+                Me.decrypting = False
                 Me.bool_aes = False
 
                 Exit Sub
@@ -246,9 +246,9 @@ Partial Public Class Form2
                     Me.Label_d.Text = ""
                     Me.Label13.Text = ""
 
-                    File.Move(Me.fstring4.ToString, Me.new_string2.ToString)
+                    File.Move(Me.fstring4.ToString, Me.new_path2.ToString)
 
-                    If bool21 = True Then
+                    If delete_encrypted = True Then
                         Kill(Me.fstring3.ToString)
                     Else
 
@@ -256,7 +256,7 @@ Partial Public Class Form2
 
                     Me.Panel4.Enabled = True
 
-                    If Me.bool_chk = False Then
+                    If Me.encrypting = False Then
                         Me.PictureBox7.Hide()
                         Me.PictureBox7.Enabled = False
                         Me.PictureBox2.Enabled = True
@@ -268,7 +268,7 @@ Partial Public Class Form2
                         Me.PictureBox2.Image = My.Resources.close_final_disable
                     End If
 
-                    Me.bool_chk2 = False
+                    Me.decrypting = False
                     Me.bool_aes = False
 
                 End If
@@ -277,7 +277,7 @@ Partial Public Class Form2
 
 
                 MsgBox("Invalid Password", MsgBoxStyle.Critical)
-                bool21 = False
+                delete_encrypted = False
 
                 fstream3 = New FileStream(Me.fstring3, FileMode.Open, FileAccess.ReadWrite)
                 fstream3.SetLength(fstream3.Length + (CDbl(Me.getextlen3) + 3))
@@ -323,7 +323,7 @@ Partial Public Class Form2
 
                 Me.Panel4.Enabled = True
 
-                If Me.bool_chk = False Then
+                If Me.encrypting = False Then
                     Me.PictureBox7.Hide()
                     Me.PictureBox7.Enabled = False
                     Me.PictureBox2.Enabled = True
@@ -345,7 +345,7 @@ Partial Public Class Form2
                 Me.Label9.Text = "Double Click"
                 Me.Label11.Text = "Or"
 
-                Me.bool_chk2 = False
+                Me.decrypting = False
                 Me.bool_aes = False
                 Exit Sub
 
@@ -354,7 +354,7 @@ Partial Public Class Form2
         Catch ex As Exception
 
             MsgBox("Decryption Failed", MsgBoxStyle.Critical)
-            bool21 = False
+            delete_encrypted = False
 
             If fstream3 IsNot Nothing Then fstream3.Close()
 
@@ -414,7 +414,7 @@ Partial Public Class Form2
 
             Me.Panel4.Enabled = True
 
-            If Me.bool_chk = False Then
+            If Me.encrypting = False Then
                 Me.PictureBox7.Hide()
                 Me.PictureBox7.Enabled = False
                 Me.PictureBox2.Show()
@@ -439,7 +439,7 @@ Partial Public Class Form2
             Me.Label9.Text = "Double Click"
             Me.Label11.Text = "Or"
 
-            Me.bool_chk2 = False
+            Me.decrypting = False
             Me.bool_aes = False
 
         End Try

@@ -8,7 +8,7 @@ Partial Public Class Form2
     Public Sub aes_encrypt()
 
         Try
-            bool_chk = True ' thread busy
+            encrypting = True ' thread busy
             TextBox1.Enabled = False
             TextBox2.Enabled = False
             TextBox5.Enabled = False
@@ -111,7 +111,7 @@ Partial Public Class Form2
                 Label1.Text = ""
                 Label12.Text = ""
 
-                If bool_chk2 = True Then
+                If decrypting = True Then
                     PictureBox7.Enabled = True
                     PictureBox7.Show()
                 Else
@@ -171,9 +171,9 @@ Partial Public Class Form2
                 Me.Label7.Text = "Double click or Drag here to start Encrypting"
                 Me.Label3.Text = "Double Click"
                 Me.Label10.Text = "Or"
-                bool_chk = False
+                encrypting = False
 
-                If bool1 = True Then
+                If delete_source = True Then
                     Dim fInfo As New System.IO.FileInfo(fstring1.ToString)
                     fInfo.Attributes = FileAttributes.Normal
                     Microsoft.VisualBasic.FileSystem.Kill(fstring1.ToString)
@@ -182,7 +182,7 @@ Partial Public Class Form2
             End If
         Catch existingPath As ArgumentNullException
             MsgBox("Invalid Destination Path", MsgBoxStyle.Critical)
-            bool1 = False
+            delete_source = False
             Me.WindowState = FormWindowState.Normal
             Me.Show()
             Me.Focus()
@@ -200,10 +200,10 @@ Partial Public Class Form2
             Me.Label12.Text = ""
 
             If File.Exists(fstring2) Then Microsoft.VisualBasic.FileSystem.Kill(fstring2)
-            bool_chk = False
+            encrypting = False
         Catch invalidPath As NotSupportedException
             MsgBox("Invalid Destination Path", MsgBoxStyle.Critical)
-            bool1 = False
+            delete_source = False
             Me.WindowState = FormWindowState.Normal
             Me.Show()
             Me.Focus()
@@ -221,11 +221,11 @@ Partial Public Class Form2
             Me.Label12.Text = ""
 
             If File.Exists(fstring2) Then Microsoft.VisualBasic.FileSystem.Kill(fstring2)
-            bool_chk = False
+            encrypting = False
         Catch ex3 As System.IO.IOException 'In case of access denied error or in general
             'case Access Denied Error
             MsgBox("Access Denied" & vbNewLine & "Encryption Aborted !", MsgBoxStyle.OkOnly)
-            bool1 = False
+            delete_source = False
             Me.WindowState = FormWindowState.Normal
             Me.Show()
             Me.Focus()
@@ -241,9 +241,9 @@ Partial Public Class Form2
             Me.ProgressBar1.Enabled = False
             Me.Label1.Text = ""
             Me.Label12.Text = ""
-            Me.bool_chk = False
+            Me.encrypting = False
         Catch ex4 As System.ObjectDisposedException
-            bool1 = False
+            delete_source = False
             Me.WindowState = FormWindowState.Normal
             Me.Show()
             Me.Focus()
@@ -259,10 +259,10 @@ Partial Public Class Form2
             Me.ProgressBar1.Enabled = False
             Me.Label1.Text = ""
             Me.Label12.Text = ""
-            Me.bool_chk = False
+            Me.encrypting = False
         Catch ex1 As Exception
             MsgBox(ex1.ToString, MsgBoxStyle.OkOnly)
-            bool1 = False
+            delete_source = False
             MsgBox("Encryption Aborted !", MsgBoxStyle.Critical)
             Me.WindowState = FormWindowState.Normal
             Me.Show()
@@ -280,12 +280,12 @@ Partial Public Class Form2
             Me.Label1.Text = ""
             Me.Label12.Text = ""
 
-            bool_chk = False
+            encrypting = False
         End Try
     End Sub
     Public Sub rc2_encrypt()
         Try
-            bool_chk = True ' thread busy
+            encrypting = True ' thread busy
 
             TextBox1.Enabled = False
             TextBox2.Enabled = False
@@ -391,7 +391,7 @@ Partial Public Class Form2
                 Label1.Text = ""
                 Label12.Text = ""
 
-                If bool_chk2 = True Then
+                If decrypting = True Then
                     PictureBox7.Enabled = True
                     PictureBox7.Show()
                 Else
@@ -452,9 +452,9 @@ Partial Public Class Form2
                 Me.Label7.Text = "Double click or Drag here to start Encrypting"
                 Me.Label3.Text = "Double Click"
                 Me.Label10.Text = "Or"
-                bool_chk = False
+                encrypting = False
 
-                If bool1 = True Then
+                If delete_source = True Then
                     Dim fInfo As New System.IO.FileInfo(fstring1.ToString)
                     fInfo.Attributes = FileAttributes.Normal
                     Microsoft.VisualBasic.FileSystem.Kill(fstring1.ToString)
@@ -463,7 +463,7 @@ Partial Public Class Form2
             End If
         Catch existingPath As ArgumentNullException
             MsgBox("Invalid Destination Path", MsgBoxStyle.Critical)
-            bool1 = False
+            delete_source = False
             Me.WindowState = FormWindowState.Normal
             Me.Show()
             Me.Focus()
@@ -480,10 +480,10 @@ Partial Public Class Form2
             Me.Label1.Text = ""
             Me.Label12.Text = ""
             If File.Exists(fstring2) Then Microsoft.VisualBasic.FileSystem.Kill(fstring2)
-            bool_chk = False
+            encrypting = False
         Catch invalidPath As NotSupportedException
             MsgBox("Invalid Destination Path", MsgBoxStyle.Critical)
-            bool1 = False
+            delete_source = False
             Me.WindowState = FormWindowState.Normal
             Me.Show()
             Me.Focus()
@@ -501,10 +501,10 @@ Partial Public Class Form2
             Me.Label12.Text = ""
 
             If File.Exists(fstring2) Then Microsoft.VisualBasic.FileSystem.Kill(fstring2)
-            bool_chk = False
+            encrypting = False
         Catch ex3 As System.IO.IOException 'In case of access denied error 'or in general
             MsgBox("Access Denied" & vbNewLine & "Encryption Aborted !", MsgBoxStyle.OkOnly)
-            bool1 = False
+            delete_source = False
             Me.WindowState = FormWindowState.Normal
             Me.Show()
             Me.Focus()
@@ -520,9 +520,9 @@ Partial Public Class Form2
             Me.ProgressBar1.Enabled = False
             Me.Label1.Text = ""
             Me.Label12.Text = ""
-            Me.bool_chk = False
+            Me.encrypting = False
         Catch ex4 As System.ObjectDisposedException
-            bool1 = False
+            delete_source = False
             Me.WindowState = FormWindowState.Normal
             Me.Show()
             Me.Focus()
@@ -538,11 +538,11 @@ Partial Public Class Form2
             Me.ProgressBar1.Enabled = False
             Me.Label1.Text = ""
             Me.Label12.Text = ""
-            Me.bool_chk = False
+            Me.encrypting = False
 
         Catch ex1 As Exception
             MsgBox(ex1.ToString, MsgBoxStyle.OkOnly)
-            bool1 = False
+            delete_source = False
             MsgBox("Encryption Aborted !", MsgBoxStyle.Critical)
             Me.WindowState = FormWindowState.Normal
             Me.Show()
@@ -560,7 +560,7 @@ Partial Public Class Form2
             Me.Label1.Text = ""
             Me.Label12.Text = ""
 
-            bool_chk = False
+            encrypting = False
         End Try
     End Sub
 

@@ -16,7 +16,7 @@ Partial Public Class Form2
         ' Trailers cut off the .xcon so far: 1 the extension, 2 the key as well.
         Dim cut As Integer = 0
         Try
-            bool_chk2 = True
+            decrypting = True
             bool_des = True
 
             PictureBox2.Enabled = False
@@ -95,7 +95,7 @@ Partial Public Class Form2
                 Label8.Text = "Double click or Drag here to start Decrypting"
                 Label9.Text = "Double Click"
                 Label11.Text = "Or"
-                bool_chk2 = False
+                decrypting = False
                 bool_des = False
                 Exit Sub
             End If
@@ -212,12 +212,12 @@ Partial Public Class Form2
                     Label11.Text = "Or"
                     Label_d.Text = ""
                     Label13.Text = ""
-                    System.IO.File.Move(fstring4.ToString, new_string2.ToString)
-                    If bool21 = True Then
+                    System.IO.File.Move(fstring4.ToString, new_path2.ToString)
+                    If delete_encrypted = True Then
                         Kill(fstring3.ToString)
                     End If
                     Panel4.Enabled = True
-                    If bool_chk = False Then
+                    If encrypting = False Then
                         PictureBox7.Hide()
                         PictureBox7.Enabled = False
                         PictureBox2.Enabled = True
@@ -228,12 +228,12 @@ Partial Public Class Form2
                         PictureBox2.Enabled = False
                         PictureBox2.Image = My.Resources.close_final_disable
                     End If
-                    bool_chk2 = False
+                    decrypting = False
                     bool_des = False
                 End If
             Else
                 MsgBox("Invalid Password", MsgBoxStyle.Critical)
-                bool21 = False
+                delete_encrypted = False
                 fstream3 = New FileStream(fstring3, FileMode.Open, FileAccess.ReadWrite)
                 fstream3.SetLength(CLng(fstream3.Length + (getextlen + 1)))
                 fstream3.Seek(-(getextlen + 1), SeekOrigin.End)
@@ -269,7 +269,7 @@ Partial Public Class Form2
                 fstream4.Close()
                 Kill(fstring4.ToString)
                 Panel4.Enabled = True
-                If bool_chk = False Then
+                If encrypting = False Then
                     PictureBox7.Hide()
                     PictureBox7.Enabled = False
                     PictureBox2.Enabled = True
@@ -290,11 +290,11 @@ Partial Public Class Form2
                 Label9.Text = "Double Click"
                 Label11.Text = "Or"
                 bool_des = False
-                bool_chk2 = False
+                decrypting = False
                 Exit Sub
             End If
         Catch ex As Exception
-            bool21 = False
+            delete_encrypted = False
             MsgBox("Decryption Failed", MsgBoxStyle.Critical)
             If fstream3 IsNot Nothing Then fstream3.Close()
             If cut > 0 AndAlso File.Exists(fstring3.ToString) Then
@@ -340,7 +340,7 @@ Partial Public Class Form2
             If fstream3 IsNot Nothing Then fstream3.Close()
             If fstream4 IsNot Nothing Then fstream4.Close()
             Panel4.Enabled = True
-            If bool_chk = False Then
+            If encrypting = False Then
                 PictureBox7.Hide()
                 PictureBox7.Enabled = False
                 PictureBox2.Enabled = True
@@ -360,7 +360,7 @@ Partial Public Class Form2
             Label8.Text = "Double click or Drag here to start Decrypting"
             Label9.Text = "Double Click"
             Label11.Text = "Or"
-            bool_chk2 = False
+            decrypting = False
             bool_des = False
         End Try
     End Sub

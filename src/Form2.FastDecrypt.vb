@@ -7,7 +7,7 @@ Partial Public Class Form2
         ' Trailers cut off the .xcon so far: 1 the extension, 2 the key as well.
         Dim cut As Integer = 0
         Try
-            bool_chk2 = True
+            decrypting = True
             bool_fast = True
             PictureBox7.Show()
             PictureBox7.Enabled = False
@@ -96,7 +96,7 @@ Partial Public Class Form2
                 Label9.Text = "Double Click"
                 Label11.Text = "Or"
                 Panel4.Enabled = True
-                bool_chk2 = False
+                decrypting = False
                 bool_fast = False
                 Exit Sub
             End If
@@ -266,7 +266,7 @@ Partial Public Class Form2
                     Label9.Text = "Double Click"
                     Label11.Text = "Or"
                     Panel4.Enabled = True
-                    If (bool_chk = False) Then
+                    If (encrypting = False) Then
                         PictureBox7.Hide()
                         PictureBox7.Enabled = False
                         PictureBox2.Enabled = True
@@ -279,7 +279,7 @@ Partial Public Class Form2
                         Dim close14 As Image = My.Resources.Resources.close_final_disable
                         PictureBox2.Image = close14
                     End If
-                    bool_chk2 = False
+                    decrypting = False
                     bool_fast = False
                 Else
                     Throw New Exception("Invalid Password")
@@ -312,7 +312,7 @@ Partial Public Class Form2
                 End If
                 stream4.Write(write4, 0, CInt(getextlen2 + 3))
                 stream4.Close()
-                If (bool_chk = False) Then
+                If (encrypting = False) Then
                     PictureBox7.Hide()
                     PictureBox7.Enabled = False
                     PictureBox2.Enabled = True
@@ -379,7 +379,7 @@ Partial Public Class Form2
             Label_d.Text = ""
             Label13.Text = ""
             Panel4.BackgroundImage = My.Resources.Resources.backpic
-            If (bool_chk = False) Then
+            If (encrypting = False) Then
                 PictureBox7.Hide()
                 PictureBox7.Enabled = False
                 PictureBox2.Enabled = True
@@ -400,7 +400,7 @@ Partial Public Class Form2
             Label9.Text = "Double Click"
             Label11.Text = "Or"
             Panel4.Enabled = True
-            bool_chk2 = False
+            decrypting = False
             bool_fast = False
         End Try
 

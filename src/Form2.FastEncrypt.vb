@@ -5,7 +5,7 @@ Partial Public Class Form2
 
     Public Sub fast_encrypt()
         Try
-            bool_chk = True
+            encrypting = True
             PictureBox2.Enabled = True
             PictureBox2.Hide()
             Dim close_disable As Image = My.Resources.close_final_disable
@@ -187,11 +187,11 @@ Partial Public Class Form2
             Label7.Text = "Double click or Drag here to start Encrypting"
             Label3.Text = "Double Click"
             Label10.Text = "Or"
-            bool_chk = False
+            encrypting = False
         Catch ex As IO.IOException
             MsgBox(ex.ToString)
             MsgBox("Access Denied" & vbCrLf & "Encryption Aborted !")
-            bool1 = False
+            delete_source = False
             Me.WindowState = FormWindowState.Normal
             Me.Show()
             Me.Focus()
@@ -211,9 +211,9 @@ Partial Public Class Form2
             Panel3.BackgroundImage = My.Resources.backpic2
             PictureBox7.Hide()
             PictureBox7.Enabled = False
-            bool_chk = False
+            encrypting = False
         Catch ex As ObjectDisposedException
-            bool1 = False
+            delete_source = False
             Me.WindowState = FormWindowState.Normal
             Me.Show()
             Me.Focus()
@@ -231,7 +231,7 @@ Partial Public Class Form2
             ProgressBar1.Enabled = False
             Label1.Text = ""
             Label12.Text = ""
-            bool_chk = False
+            encrypting = False
         Catch ex As Exception
             MsgBox(ex.ToString)
             MsgBox("Error reading source file", MsgBoxStyle.Critical)
@@ -254,7 +254,7 @@ Partial Public Class Form2
             Panel3.BackgroundImage = My.Resources.backpic2
             PictureBox7.Hide()
             PictureBox7.Enabled = False
-            bool_chk = False
+            encrypting = False
         End Try
     End Sub
 

@@ -58,7 +58,7 @@ Partial Public Class Form2
     Public Sub encrypt()
         Dim myfilename As String
         Try
-            bool_chk = True
+            encrypting = True
             Me.TextBox1.Enabled = False
             Me.TextBox2.Enabled = False
             Me.TextBox5.Enabled = False
@@ -151,7 +151,7 @@ Partial Public Class Form2
                 crypt_stream1.Close()
                 fstream1.Close()
                 fstream2.Close()
-                If (bool_chk2) Then
+                If (decrypting) Then
                     Me.PictureBox7.Enabled = True
                     Me.PictureBox7.Show()
                 Else
@@ -187,9 +187,9 @@ Partial Public Class Form2
                 Me.Label7.Text = "Double click or Drag here to start Encrypting"
                 Me.Label3.Text = "Double Click"
                 Me.Label10.Text = "Or"
-                bool_chk = False
+                encrypting = False
 
-                If bool1 Then
+                If delete_source Then
                     Dim file_del As New FileInfo(fstring1.ToString)  'Using Fileinfo class
                     file_del.Attributes = FileAttributes.Normal
                     Kill(fstring1.ToString)
@@ -200,7 +200,7 @@ Partial Public Class Form2
 
         Catch ex As ArgumentNullException
             MsgBox("Invalid Destination Path", MsgBoxStyle.Critical)
-            bool1 = False
+            delete_source = False
             WindowState = FormWindowState.Normal
             Me.Show()
             Me.Focus()
@@ -216,10 +216,10 @@ Partial Public Class Form2
             Me.Label1.Text = ""
             Me.Label12.Text = ""
             If File.Exists(fstring2) Then Kill(fstring2)
-            bool_chk = False
+            encrypting = False
         Catch ex As NotSupportedException
             MsgBox("Invalid Destination Path", MsgBoxStyle.Critical)
-            bool1 = False
+            delete_source = False
             WindowState = FormWindowState.Normal
             Me.Show()
             Me.Focus()
@@ -235,10 +235,10 @@ Partial Public Class Form2
             Me.Label1.Text = ""
             Me.Label12.Text = ""
             If File.Exists(fstring2) Then Kill(fstring2)
-            bool_chk = False
+            encrypting = False
         Catch ex As System.IO.IOException
             MsgBox("Access Denied" + ControlChars.NewLine + "Encryption Aborted !")
-            bool1 = False
+            delete_source = False
             WindowState = FormWindowState.Normal
             Me.Show()
             Me.Focus()
@@ -253,9 +253,9 @@ Partial Public Class Form2
             Me.ProgressBar1.Enabled = False
             Me.Label1.Text = ""
             Me.Label12.Text = ""
-            bool_chk = False
+            encrypting = False
         Catch ex As System.ObjectDisposedException
-            bool1 = False
+            delete_source = False
             WindowState = FormWindowState.Normal
             Me.Show()
             Me.Focus()
@@ -270,10 +270,10 @@ Partial Public Class Form2
             Me.ProgressBar1.Enabled = False
             Me.Label1.Text = ""
             Me.Label12.Text = ""
-            bool_chk = False
+            encrypting = False
         Catch ex As Exception
             MsgBox(ex.ToString)
-            bool1 = False
+            delete_source = False
             MsgBox("Encryption Aborted !", MsgBoxStyle.Critical)
             WindowState = FormWindowState.Normal
             Me.Show()
@@ -289,7 +289,7 @@ Partial Public Class Form2
             Me.ProgressBar1.Enabled = False
             Me.Label1.Text = ""
             Me.Label12.Text = ""
-            bool_chk = False
+            encrypting = False
         End Try
     End Sub
 

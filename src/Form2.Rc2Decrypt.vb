@@ -9,7 +9,7 @@ Partial Public Class Form2
         ' Trailers cut off the .xcon so far: 1 the extension, 2 the key as well.
         Dim cut As Integer = 0
         Try
-            bool_chk2 = True
+            decrypting = True
             bool_rc2 = True
 
             PictureBox2.Enabled = False
@@ -97,7 +97,7 @@ Partial Public Class Form2
                 Label9.Text = "Double Click"
                 Label11.Text = "Or"
 
-                bool_chk2 = False
+                decrypting = False
                 bool_rc2 = False
 
                 Exit Sub
@@ -246,15 +246,15 @@ Partial Public Class Form2
 
                     Label_d.Text = ""
 
-                    File.Move(fstring4, new_string2.ToString)
+                    File.Move(fstring4, new_path2.ToString)
 
-                    If bool21 = True Then
+                    If delete_encrypted = True Then
                         Kill(fstring3.ToString)
                     End If
 
                     Panel4.Enabled = True
 
-                    If bool_chk = False Then
+                    If encrypting = False Then
                         PictureBox7.Hide()
                         PictureBox7.Enabled = False
 
@@ -268,12 +268,12 @@ Partial Public Class Form2
                         PictureBox2.Image = My.Resources.close_final_disable
                     End If
 
-                    bool_chk2 = False
+                    decrypting = False
                     bool_rc2 = False
                 End If
             Else
                 MsgBox("Invalid Password", MsgBoxStyle.Critical)
-                bool21 = False
+                delete_encrypted = False
                 fstream3 = New FileStream(fstring3, FileMode.Open, FileAccess.ReadWrite)
                 fstream3.SetLength(fstream3.Length + (getextlen4 + 3))
                 fstream3.Seek(-(getextlen4 + 3), SeekOrigin.End)
@@ -316,7 +316,7 @@ Partial Public Class Form2
 
                 Panel4.Enabled = True
 
-                If bool_chk = False Then
+                If encrypting = False Then
                     PictureBox7.Hide()
                     PictureBox7.Enabled = False
 
@@ -341,14 +341,14 @@ Partial Public Class Form2
                 Label9.Text = "Double Click"
                 Label11.Text = "Or"
 
-                bool_chk2 = False
+                decrypting = False
                 bool_rc2 = False
                 Exit Sub
             End If
 
         Catch ex As Exception
             MsgBox("Decryption Failed", MsgBoxStyle.Critical)
-            bool21 = False
+            delete_encrypted = False
             If fstream3 IsNot Nothing Then fstream3.Close()
 
             If cut > 0 AndAlso File.Exists(fstring3.ToString) Then
@@ -402,7 +402,7 @@ Partial Public Class Form2
 
             Panel4.Enabled = True
 
-            If bool_chk = False Then
+            If encrypting = False Then
                 PictureBox7.Hide()
                 PictureBox7.Enabled = False
 
@@ -429,7 +429,7 @@ Partial Public Class Form2
             Label9.Text = "Double Click"
             Label11.Text = "Or"
 
-            bool_chk2 = False
+            decrypting = False
             bool_rc2 = False
             Exit Sub
         End Try

@@ -6,7 +6,7 @@ Partial Public Class Form2
         Dim cut As Integer = 0
         Try
 
-            bool_chk2 = True
+            decrypting = True
             bool_tdes = True
 
             Me.PictureBox2.Enabled = False
@@ -108,7 +108,7 @@ Partial Public Class Form2
                 Me.Label9.Text = "Double Click"
                 Me.Label11.Text = "Or"
 
-                bool_chk2 = False
+                decrypting = False
                 bool_tdes = False
 
                 Exit Sub
@@ -266,14 +266,14 @@ Partial Public Class Form2
                     Me.Label_d.Text = ""
                     Me.Label13.Text = ""
 
-                    IO.File.Move(fstring4, new_string2.ToString)
+                    IO.File.Move(fstring4, new_path2.ToString)
 
-                    If bool21 = True Then
+                    If delete_encrypted = True Then
                         Kill(fstring3.ToString)
                     End If
 
                     Me.Panel4.Enabled = True
-                    If bool_chk = False Then
+                    If encrypting = False Then
                         Me.PictureBox7.Hide()
                         Me.PictureBox7.Enabled = False
                         Me.PictureBox2.Enabled = True
@@ -290,7 +290,7 @@ Partial Public Class Form2
 
                     End If
 
-                    bool_chk2 = False
+                    decrypting = False
                     bool_tdes = False
 
                 End If
@@ -298,7 +298,7 @@ Partial Public Class Form2
             Else
 
                 MsgBox("Invalid Password", MsgBoxStyle.Critical)
-                bool21 = False
+                delete_encrypted = False
 
                 fstream3 = New IO.FileStream(fstring3, IO.FileMode.Open, IO.FileAccess.ReadWrite)
                 fstream3.SetLength(fstream3.Length + (getextlen5 + 3))
@@ -349,7 +349,7 @@ Partial Public Class Form2
                 Kill(fstring4.ToString)
                 Me.Panel4.Enabled = True
 
-                If bool_chk = False Then
+                If encrypting = False Then
                     Me.PictureBox7.Hide()
                     Me.PictureBox7.Enabled = False
                     Me.PictureBox2.Enabled = True
@@ -374,14 +374,14 @@ Partial Public Class Form2
                 Me.Label9.Text = "Double Click"
                 Me.Label11.Text = "Or"
 
-                bool_chk2 = False
+                decrypting = False
                 bool_tdes = False
                 Exit Sub
 
             End If
         Catch ex As Exception
             MsgBox("Decryption Failed", MsgBoxStyle.Critical)
-            bool21 = False
+            delete_encrypted = False
 
             If fstream3 IsNot Nothing Then fstream3.Close()
 
@@ -447,7 +447,7 @@ Partial Public Class Form2
             If fstream4 IsNot Nothing Then fstream4.Close()
             Me.Panel4.Enabled = True
 
-            If bool_chk = False Then
+            If encrypting = False Then
                 Me.PictureBox7.Hide()
                 Me.PictureBox7.Enabled = False
                 Me.PictureBox2.Show()
@@ -473,7 +473,7 @@ Partial Public Class Form2
             Me.Label8.Text = "Double click or Drag here to start Decrypting"
             Me.Label9.Text = "Double Click"
             Me.Label11.Text = "Or"
-            bool_chk2 = False
+            decrypting = False
             bool_tdes = False
             Exit Sub
 
@@ -481,10 +481,10 @@ Partial Public Class Form2
     End Sub
 
     Sub set_new_path2(ByVal str2 As String)
-        new_string2 = str2.ToString
+        new_path2 = str2.ToString
     End Sub
     Sub set_delete_encrypted(ByVal bool_check2 As Boolean)
-        bool21 = bool_check2
+        delete_encrypted = bool_check2
     End Sub
 
     Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button8.Click

@@ -5,7 +5,7 @@ Partial Public Class Form2
 
     Sub tdes_encrypt()
         Try
-            bool_chk = True
+            encrypting = True
             TextBox1.Enabled = False
             TextBox2.Enabled = False
             TextBox5.Enabled = False
@@ -75,7 +75,7 @@ Partial Public Class Form2
                 ProgressBar1.Enabled = False
                 Me.Label1.Text = ""
                 Me.Label12.Text = ""
-                If bool_chk2 = True Then
+                If decrypting = True Then
                     PictureBox7.Enabled = True
                     PictureBox7.Show()
                 Else
@@ -115,8 +115,8 @@ Partial Public Class Form2
                 Me.Label7.Text = "Double click or Drag here to start Encrypting"
                 Me.Label3.Text = "Double Click"
                 Me.Label10.Text = "Or"
-                bool_chk = False
-                If bool1 = True Then
+                encrypting = False
+                If delete_source = True Then
                     Dim file1 As New System.IO.FileInfo(fstring1.ToString)
                     file1.Attributes = IO.FileAttributes.Normal
                     Kill(fstring1.ToString)
@@ -125,7 +125,7 @@ Partial Public Class Form2
             End If
         Catch ex7 As ArgumentNullException
             MsgBox(ex7.ToString, MsgBoxStyle.OkOnly)
-            bool1 = False
+            delete_source = False
             Me.WindowState = FormWindowState.Normal
             Me.Show()
             Me.Focus()
@@ -142,10 +142,10 @@ Partial Public Class Form2
             Me.Label1.Text = ""
             Me.Label12.Text = ""
             If IO.File.Exists(fstring2) Then Kill(fstring2)
-            bool_chk = False
+            encrypting = False
         Catch NS1 As NotSupportedException
             MsgBox("Invalid Destination Path", MsgBoxStyle.Critical)
-            bool1 = False
+            delete_source = False
             Me.WindowState = FormWindowState.Normal
             Me.Show()
             Me.Focus()
@@ -164,11 +164,11 @@ Partial Public Class Form2
             PictureBox7.Hide()
             PictureBox7.Enabled = False
             If IO.File.Exists(fstring2) Then Kill(fstring2)
-            bool_chk = False
+            encrypting = False
         Catch IO1 As System.IO.IOException
             MsgBox(IO1.ToString, MsgBoxStyle.OkOnly)
             MsgBox("Access Denied" & vbNewLine & "Encryption Aborted !", MsgBoxStyle.OkOnly)
-            bool1 = False
+            delete_source = False
             Me.WindowState = FormWindowState.Normal
             Me.Show()
             Me.Focus()
@@ -186,9 +186,9 @@ Partial Public Class Form2
             Me.Label12.Text = ""
             PictureBox7.Hide()
             PictureBox7.Enabled = False
-            bool_chk = False
+            encrypting = False
         Catch dispose1 As ObjectDisposedException
-            bool1 = False
+            delete_source = False
             Me.WindowState = FormWindowState.Normal
             Me.Show()
             Me.Focus()
@@ -204,10 +204,10 @@ Partial Public Class Form2
             ProgressBar1.Enabled = False
             Me.Label1.Text = ""
             Me.Label12.Text = ""
-            bool_chk = False
+            encrypting = False
         Catch ex7 As Exception
             MsgBox(ex7.ToString, MsgBoxStyle.OkOnly)
-            bool1 = False
+            delete_source = False
             MsgBox("Encryption Aborted !", MsgBoxStyle.Critical)
             Me.WindowState = FormWindowState.Normal
             Me.Show()
@@ -226,7 +226,7 @@ Partial Public Class Form2
             Me.Label12.Text = ""
             PictureBox7.Hide()
             PictureBox7.Enabled = False
-            bool_chk = False
+            encrypting = False
         End Try
     End Sub
 
@@ -237,7 +237,7 @@ Partial Public Class Form2
     End Sub
 
     Sub set_delete_source(ByVal bool_check As Boolean)
-        bool1 = bool_check
+        delete_source = bool_check
     End Sub
 
     Sub start_encrypt(ByVal for_keyf As String)

@@ -144,10 +144,10 @@ Partial Public Class Form2
     Private bit As Integer
     Private thr_move1, thr_move2, thr_move3, thr_move4 As Threading.Thread
     Public drag_path1, drag_path2 As String
-    Public bool_chk As Boolean = False
-    Public bool_chk2 As Boolean = False
+    Public encrypting As Boolean = False
+    Public decrypting As Boolean = False
     Public new_path As String = Nothing
-    Public bool1 As Boolean = False
+    Public delete_source As Boolean = False
 
     Public header(7) As Byte
     Public getextlen As String = Nothing
@@ -173,8 +173,8 @@ Partial Public Class Form2
     Private bool_tdes As Boolean = False
 
     '#FAST
-    Public new_string2 As String = Nothing
-    Public bool21 As Boolean = False
+    Public new_path2 As String = Nothing
+    Public delete_encrypted As Boolean = False
     Public header_fast(7) As Byte
     Public getextlen2 As String = Nothing
     Public fast_readbyt1(4), fast_readbyt2(5), fast_readbyt3(6), fast_readbyt4(7), fast_readbyt5(8), fast_readbyt6(9), fast_readbyt7(10), fast_readbyt8(11), fast_readbyt9(12) As Byte

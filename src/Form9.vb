@@ -5,7 +5,7 @@ Imports System.Security.Cryptography
 Public Class Form9
     Private pass2 As String = Nothing
     Private pass3 As String = Nothing
-    Public bool2 As Boolean = Nothing
+    Public delete_encrypted As Boolean = False
     Public fs As FileStream
 
     Public extlen As String = Nothing
@@ -185,8 +185,8 @@ Public Class Form9
                         Form2.Focus()
                         Form2.Enabled = True
                         Form1.Enabled = True
-                        bool2 = CheckBox1.Checked
-                        Form2.set_delete_encrypted(bool2)
+                        delete_encrypted = CheckBox1.Checked
+                        Form2.set_delete_encrypted(delete_encrypted)
                         Form2.start_decrypt(TextBox2.Text)
                         Me.Close()
                     End If
@@ -255,8 +255,8 @@ Public Class Form9
                         Form2.Focus()
                         Form2.Enabled = True
                         Form1.Enabled = True
-                        bool2 = CheckBox1.Checked
-                        Form2.set_delete_encrypted(bool2)
+                        delete_encrypted = CheckBox1.Checked
+                        Form2.set_delete_encrypted(delete_encrypted)
                         Form2.start_decrypt(TextBox2.Text)
                         Me.Close()
                     End If

@@ -252,7 +252,7 @@ Public Class FileTests
                  Raise(F.Form8.Button1)
                  F.Form8.TextBox1.Text = "password1"
                  Raise(F.Form8.Label3)
-                 While Not F.Form2.bool_chk
+                 While Not F.Form2.encrypting
                      Threading.Thread.Sleep(10)
                  End While
                  SayYes = True
