@@ -22,7 +22,7 @@ Partial Public Class Form2
 
             Me.countbyte2 = 0
             Me.flen2 = 0
-            Me.currentbyte2 = Nothing
+            Me.currentbyte2 = 0
 
             fstream3 = New FileStream(Me.fstring3, FileMode.Open, FileAccess.ReadWrite)
             fstream4 = New FileStream(Me.fstring4, FileMode.OpenOrCreate, FileAccess.Write)
@@ -122,7 +122,7 @@ Partial Public Class Form2
 
                 crypt_stream4 = New CryptoStream(fstream4, crypt4.CreateDecryptor(), CryptoStreamMode.Write)
 
-                Dim i As Integer = Nothing
+                Dim i As Integer = 0
 
                 i = Me.fstring3.Length - 1
 
@@ -142,7 +142,7 @@ Partial Public Class Form2
                 Dim watch As Stopwatch = New Stopwatch()
                 Dim watch4 As Stopwatch = New Stopwatch()
 
-                Dim t As Long = Nothing
+                Dim t As Long = 0
                 While (Me.countbyte2 < Me.flen2)
 
                     watch.Start()

@@ -80,20 +80,20 @@ Partial Public Class Form2
                 If ProgressBar1.Value = 0 Then
                     Me.Label12.Text = ""
                 Else
-                    Dim rem_ As Integer
+                    Dim remaining As Integer
 
-                    rem_ = (((clock1 / 1000) / ProgressBar1.Value) * (100 - ProgressBar1.Value))
+                    remaining = (((clock1 / 1000) / ProgressBar1.Value) * (100 - ProgressBar1.Value))
 
-                    If rem_ >= 60 And rem_ < 3600 Then
+                    If remaining >= 60 And remaining < 3600 Then
                         Me.Label12.Location = New System.Drawing.Point(352, 198)
-                        Me.Label12.Text = Convert.ToInt32(rem_ \ 60).ToString & "  min.  " & (rem_ Mod 60) & "  sec. Remaining"
+                        Me.Label12.Text = (remaining \ 60).ToString & "  min.  " & (remaining Mod 60) & "  sec. Remaining"
 
-                    ElseIf rem_ >= 3600 Then
-                        Me.Label12.Text = Convert.ToInt32(rem_ \ 3600).ToString & "  hrs.  " & ((rem_ Mod 3600) \ 60) & "  min.  " & (rem_ Mod 60) & "  sec. Remaining"
+                    ElseIf remaining >= 3600 Then
+                        Me.Label12.Text = (remaining \ 3600).ToString & "  hrs.  " & ((remaining Mod 3600) \ 60) & "  min.  " & (remaining Mod 60) & "  sec. Remaining"
 
-                    ElseIf rem_ < 60 Then
+                    ElseIf remaining < 60 Then
                         Me.Label12.Location = New System.Drawing.Point(392, 198)
-                        Me.Label12.Text = Convert.ToInt32(rem_).ToString & "  sec. Remaining"
+                        Me.Label12.Text = remaining.ToString & "  sec. Remaining"
                     End If
                 End If
 
@@ -180,7 +180,7 @@ Partial Public Class Form2
                 End If
 
             End If
-        Catch existingPath As ArgumentNullException
+        Catch missingPath As ArgumentNullException
             MsgBox("Invalid Destination Path", MsgBoxStyle.Critical)
             delete_source = False
             Me.WindowState = FormWindowState.Normal
@@ -361,20 +361,20 @@ Partial Public Class Form2
                 If ProgressBar1.Value = 0 Then
                     Me.Label12.Text = ""
                 Else
-                    Dim rem_ As Integer
+                    Dim remaining As Integer
 
-                    rem_ = (((clock1 / 1000) / ProgressBar1.Value) * (100 - ProgressBar1.Value))
+                    remaining = (((clock1 / 1000) / ProgressBar1.Value) * (100 - ProgressBar1.Value))
 
-                    If rem_ >= 60 And rem_ < 3600 Then
+                    If remaining >= 60 And remaining < 3600 Then
                         Me.Label12.Location = New System.Drawing.Point(352, 198)
-                        Me.Label12.Text = Convert.ToInt32(rem_ \ 60).ToString & "  min.  " & (rem_ Mod 60) & "  sec. Remaining"
+                        Me.Label12.Text = (remaining \ 60).ToString & "  min.  " & (remaining Mod 60) & "  sec. Remaining"
 
-                    ElseIf rem_ >= 3600 Then
-                        Me.Label12.Text = Convert.ToInt32(rem_ \ 3600).ToString & "  hrs.  " & ((rem_ Mod 3600) \ 60) & "  min.  " & (rem_ Mod 60) & "  sec. Remaining"
+                    ElseIf remaining >= 3600 Then
+                        Me.Label12.Text = (remaining \ 3600).ToString & "  hrs.  " & ((remaining Mod 3600) \ 60) & "  min.  " & (remaining Mod 60) & "  sec. Remaining"
 
-                    ElseIf rem_ < 60 Then
+                    ElseIf remaining < 60 Then
                         Me.Label12.Location = New System.Drawing.Point(392, 198)
-                        Me.Label12.Text = Convert.ToInt32(rem_).ToString & "  sec. Remaining"
+                        Me.Label12.Text = remaining.ToString & "  sec. Remaining"
                     End If
                 End If
 
@@ -461,7 +461,7 @@ Partial Public Class Form2
                 End If
 
             End If
-        Catch existingPath As ArgumentNullException
+        Catch missingPath As ArgumentNullException
             MsgBox("Invalid Destination Path", MsgBoxStyle.Critical)
             delete_source = False
             Me.WindowState = FormWindowState.Normal

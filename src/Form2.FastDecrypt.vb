@@ -251,13 +251,13 @@ Partial Public Class Form2
                         End If
                     Next
 
-                    Dim extension As String = ""
+                    Dim path_no_ext As String = ""
                     Dim count2 As Integer = 0
                     While count2 <= count1 - 1
-                        extension = extension + fstring3(count2)
+                        path_no_ext = path_no_ext + fstring3(count2)
                         count2 += 1
                     End While
-                    Dim fname As String = extension + "." + part4
+                    Dim fname As String = path_no_ext + "." + part4
                     fstring4 = fname
                     System.IO.File.Move(fstring3, fname)
 

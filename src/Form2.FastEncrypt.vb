@@ -160,20 +160,20 @@ Partial Public Class Form2
             new_name = fstring1.Substring(fstring1.Length - f)
             Dim g As Integer
             Dim h As Integer
-            Dim i1 As String
-            i1 = String.Empty
+            Dim path_no_ext As String
+            path_no_ext = String.Empty
             For g = fstring1.Length() - 1 To 0 Step -1
                 If fstring1(g) = "." Then
                     Exit For
                 End If
             Next
             For h = 0 To g - 1
-                i1 = i1 & fstring1(h)
+                path_no_ext = path_no_ext & fstring1(h)
             Next
 
 
             Dim strs As String
-            strs = i1 & ".xcon"
+            strs = path_no_ext & ".xcon"
             fstring3 = strs
             IO.File.Move(fstring1, strs)
             PictureBox2.Show()

@@ -108,13 +108,13 @@ Partial Public Class Form2
                 crypt_stream1.Write(buffer1, 0, currentbyte1)
                 countbyte1 = countbyte1 + currentbyte1
                 Me.ProgressBar1.Value = (countbyte1 / flen1) * 100
-                Dim timer1 = dotnetwatch1.ElapsedMilliseconds
+                Dim clock1 = dotnetwatch1.ElapsedMilliseconds
                 Me.Label1.Text = Me.ProgressBar1.Value.ToString + "%  Encrypted"
                 dotnetwatch1.Stop()
                 If (Me.ProgressBar1.Value = 0) Then
                     Me.Label12.Text = ""
                 Else
-                    Dim eta2 As Integer = (timer1 / 1000) / (Me.ProgressBar1.Value) * (100 - Me.ProgressBar1.Value)
+                    Dim eta2 As Integer = (clock1 / 1000) / (Me.ProgressBar1.Value) * (100 - Me.ProgressBar1.Value)
 
                     If (eta2 >= 60 And eta2 < 3600) Then
                         Me.Label12.Location = New System.Drawing.Point(352, 198)

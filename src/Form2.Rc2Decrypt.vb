@@ -140,7 +140,7 @@ Partial Public Class Form2
 
                 Dim stopwatch_dec As New Stopwatch
                 Dim stopwatch_timer_dec As New Stopwatch
-                Dim time_remaining As Long
+                Dim time_elapsed As Long
                 Dim time_remaining_int As Integer
 
                 While countbyte2 < flen2
@@ -152,7 +152,7 @@ Partial Public Class Form2
                     countbyte2 += currentbyte2
 
                     ProgressBar2.Value = CInt(countbyte2 / flen2 * 100)
-                    time_remaining = stopwatch_dec.ElapsedMilliseconds
+                    time_elapsed = stopwatch_dec.ElapsedMilliseconds
 
                     Label_d.Text = (ProgressBar2.Value).ToString & "% Decrypted"
 
@@ -162,7 +162,7 @@ Partial Public Class Form2
                         Label13.Text = ""
 
                     Else
-                        time_remaining_int = (time_remaining / 1000 / ProgressBar2.Value) * (100 - ProgressBar2.Value)
+                        time_remaining_int = (time_elapsed / 1000 / ProgressBar2.Value) * (100 - ProgressBar2.Value)
                         If time_remaining_int >= 60 And time_remaining_int < 3600 Then
                             Label13.Location = New Point(322, 239)
                             Label13.Text = (time_remaining_int \ 60).ToString & "  min.  " & time_remaining_int Mod 60 & "  sec. Remaining"

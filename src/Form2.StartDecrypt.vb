@@ -19,8 +19,8 @@ Partial Public Class Form2
             keyf12(gg) = CByte((Convert.ToInt64(for_keyf1(gg)) + (gg + sum_ascii)) Mod 256)
             sum_ascii = sum_ascii - 1
         Next
-        Dim byteConverter0 As New ASCIIEncoding()
-        byteConverter0.GetBytes(Encoding.ASCII.GetString(keyf12), lop1, Encoding.ASCII.GetString(keyf12).Length, byte_key, lop1)
+        Dim byteConverter As New ASCIIEncoding()
+        byteConverter.GetBytes(Encoding.ASCII.GetString(keyf12), lop1, Encoding.ASCII.GetString(keyf12).Length, byte_key, lop1)
         Dim sha As New SHA1CryptoServiceProvider()
         Dim encrypted_key As Byte() = sha.ComputeHash(byte_key)
         If (File.Exists(drag_path2) = True Or File.Exists(path2) = True) Then
@@ -45,11 +45,11 @@ Partial Public Class Form2
         End If
         If (substr5 = "xcon") Then
             Dim fs = New FileStream(fstring3, FileMode.Open, FileAccess.Read)
-            Dim bytes_ = New [Byte](3) {}
-            fs.Seek(-3, SeekOrigin.[End])
-            fs.Read(bytes_, 0, 3)
+            Dim trailer = New Byte(3) {}
+            fs.Seek(-3, SeekOrigin.End)
+            fs.Read(trailer, 0, 3)
             Dim data As String = Nothing
-            data = Encoding.ASCII.GetString(bytes_)
+            data = Encoding.ASCII.GetString(trailer)
             fs.Close()
             If (data(0) & data(1) = "f#") Then
                 keyg1(0) = encrypted_key(13)

@@ -242,10 +242,10 @@ Partial Public Class Form6
             fstream.Seek(-20, SeekOrigin.End)
             fr = New StreamReader(fstream)
             Dim ch(20) As Byte
-            Dim awhat As System.Text.ASCIIEncoding
+            Dim ascii As System.Text.ASCIIEncoding
             fstream.Read(ch, 0, 20)
-            awhat = New System.Text.ASCIIEncoding
-            Dim h_m As String = awhat.GetString(ch)
+            ascii = New System.Text.ASCIIEncoding
+            Dim h_m As String = ascii.GetString(ch)
             MsgBox(h_m.ToString)
             h_point = h_m.Substring(0, h_m.LastIndexOf(";"))
             no_lines = h_m.Substring(h_m.LastIndexOf(";") + 1)
