@@ -42,7 +42,7 @@ Public Class Form1
 
 
     Public Sub compuhash1(ByVal pass_hash As String)
-        keyf = pass_hash.ToString()
+        keyf = pass_hash
 
         Dim keystr(10000) As Byte
         Dim enc_enc As New ASCIIEncoding
@@ -64,7 +64,7 @@ Public Class Form1
     End Sub
 
     Public Sub compuhash2(ByVal pass_hash2 As String)
-        keyf1 = pass_hash2.ToString()
+        keyf1 = pass_hash2
 
         Dim keystr(10000) As Byte
         Dim enc_enc As New ASCIIEncoding
@@ -156,7 +156,7 @@ Public Class Form1
                 Dim crypt_stream As New CryptoStream(readstream, descry.CreateDecryptor, CryptoStreamMode.Read)
                 Dim reader As New StreamReader(crypt_stream)
                 readed_data = reader.ReadToEnd()
-                RichTextBox1.Text = readed_data.ToString()
+                RichTextBox1.Text = readed_data
                 RichTextBox1.Enabled = True
                 crypt_stream.Close()
                 readstream.Close()
@@ -184,7 +184,7 @@ Public Class Form1
 
     Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Try
-            If proc1 IsNot Nothing AndAlso proc1.ProcessName.ToString() = "Encryption" Then
+            If proc1 IsNot Nothing AndAlso proc1.ProcessName = "Encryption" Then
                 proc1.Kill()
             End If
 
@@ -261,7 +261,7 @@ Public Class Form1
             filetype = path_str.Substring(i + 1)
             Me.Enabled = False
 
-            If (filetype.ToString() = "wxx") Then
+            If (filetype = "wxx") Then
                 flag_drag = 1
                 Form5.Enabled = True
                 Form5.Visible = True
@@ -279,7 +279,7 @@ Public Class Form1
                 Form5.TextBox1.Focus()
 
                 Form2.Enabled = False
-            ElseIf (filetype.ToString() = "txt") Then
+            ElseIf (filetype = "txt") Then
 
                 flag_drag = 1
                 Dim filestream As FileStream
@@ -288,7 +288,7 @@ Public Class Form1
                 Dim reader As New StreamReader(filestream)
                 Dim txt As String = reader.ReadToEnd
 
-                RichTextBox1.Text = txt.ToString
+                RichTextBox1.Text = txt
                 Form4.Visible = True
                 Form4.Enabled = True
                 Form4.Opacity = 0.001

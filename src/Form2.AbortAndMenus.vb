@@ -74,8 +74,8 @@ Partial Public Class Form2
                     Label8.Text = "Start Decrypting"
                     Label9.Text = ""
                     Label11.Text = ""
-                    fstring3 = path2.ToString
-                    TextBox3.Text = fstring3.ToString
+                    fstring3 = path2
+                    TextBox3.Text = fstring3
                     len2 = fstring3.Length
                     ' Form9 is shown modeless, so this form and Form1 are disabled to block a
                     ' second operation; nothing in this class enables them again.
@@ -106,7 +106,7 @@ Partial Public Class Form2
             If encrypting = True Then
                 ' If encryption is running, it is offered for abort first; answering No falls
                 ' through to the decryption check below.
-                If MessageBox.Show(" Abort Encryption ?", Convert.ToString("Conceal"), MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly) = Windows.Forms.DialogResult.Yes Then
+                If MessageBox.Show(" Abort Encryption ?", "Conceal", MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly) = Windows.Forms.DialogResult.Yes Then
                     If decrypting = False Then
                         PictureBox2.Show()
                         PictureBox7.Hide()
@@ -188,7 +188,7 @@ Partial Public Class Form2
                     End If
 
                 ElseIf decrypting = True Then
-                    If MessageBox.Show(" Abort Decryption ?", Convert.ToString("Conceal"), MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly) = Windows.Forms.DialogResult.Yes Then
+                    If MessageBox.Show(" Abort Decryption ?", "Conceal", MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly) = Windows.Forms.DialogResult.Yes Then
                         ' encrypting is always true inside this branch, so the Else path always
                         ' runs.
                         If encrypting = False Then
@@ -228,7 +228,7 @@ Partial Public Class Form2
                 End If
 
             ElseIf decrypting = True Then
-                If MessageBox.Show(" Abort Decryption ?", Convert.ToString("Conceal"), MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly) = Windows.Forms.DialogResult.Yes Then
+                If MessageBox.Show(" Abort Decryption ?", "Conceal", MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly) = Windows.Forms.DialogResult.Yes Then
                     If encrypting = False Then
                         PictureBox2.Show()
                         PictureBox7.Hide()
@@ -342,7 +342,7 @@ Partial Public Class Form2
 
     Private Sub CloseToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseToolStripMenuItem1.Click
         ' Confirming closes this form first, then Form1 and Form6.
-        If MessageBox.Show(" Quit Conceal ?", Convert.ToString("Conceal"), MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly) = Windows.Forms.DialogResult.Yes Then
+        If MessageBox.Show(" Quit Conceal ?", "Conceal", MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly) = Windows.Forms.DialogResult.Yes Then
             Me.Close()
             Form1.Close()
             Form6.Close()

@@ -135,7 +135,7 @@ Partial Public Class Form2
 
                 Dim new_string3 As String = Me.fstring3.Substring((i) + 1)
                 Me.Label8.Location = New Point(4, 125)
-                Me.Label8.Text = "Decrypting File" & vbNewLine & vbNewLine & new_string3.ToString
+                Me.Label8.Text = "Decrypting File" & vbNewLine & vbNewLine & new_string3
                 Me.Label9.Text = ""
                 Me.Label11.Text = ""
                 Me.ProgressBar2.Enabled = True
@@ -171,7 +171,7 @@ Partial Public Class Form2
                             Me.Label13.Text = (t1 \ 3600).ToString & "  hrs.  " & ((t1 Mod 3600) \ 60) & "  min.  " & (t1 Mod 60) & "  sec. Remaining"
                         ElseIf t1 < 60 Then
                             Me.Label13.Location = New Point(392, 239)
-                            Me.Label13.Text = Convert.ToInt32(t1).ToString & "  sec. Remaining"
+                            Me.Label13.Text = t1.ToString & "  sec. Remaining"
                         End If
 
                     End If
@@ -246,10 +246,10 @@ Partial Public Class Form2
                     Me.Label_d.Text = ""
                     Me.Label13.Text = ""
 
-                    File.Move(Me.fstring4.ToString, Me.new_path2.ToString)
+                    File.Move(Me.fstring4, Me.new_path2)
 
                     If delete_encrypted = True Then
-                        Kill(Me.fstring3.ToString)
+                        Kill(Me.fstring3)
                     Else
 
                     End If
@@ -319,7 +319,7 @@ Partial Public Class Form2
 
                 fstream3.Close()
                 fstream4.Close()
-                Kill(Me.fstring4.ToString)
+                Kill(Me.fstring4)
 
                 Me.Panel4.Enabled = True
 
@@ -358,7 +358,7 @@ Partial Public Class Form2
 
             If fstream3 IsNot Nothing Then fstream3.Close()
 
-            If cut > 0 AndAlso File.Exists(Me.fstring3.ToString) Then
+            If cut > 0 AndAlso File.Exists(Me.fstring3) Then
 
                 If cut = 2 Then
                     fstream3 = New FileStream(Me.fstring3, FileMode.Open, FileAccess.ReadWrite)
@@ -401,7 +401,7 @@ Partial Public Class Form2
 
                 fstream4.Close()
 
-                Kill(Me.fstring4.ToString)
+                Kill(Me.fstring4)
 
             End If
 

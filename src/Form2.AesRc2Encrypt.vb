@@ -50,7 +50,7 @@ Partial Public Class Form2
             substr1 = fstring1.Substring(i1 + 1)
 
             Me.Label7.Location = New System.Drawing.Point(4, 125)
-            Me.Label7.Text = "Encrypting file" & vbNewLine & vbNewLine & substr1.ToString
+            Me.Label7.Text = "Encrypting file" & vbNewLine & vbNewLine & substr1
             Me.Label3.Text = ""
             Me.Label10.Text = ""
 
@@ -160,7 +160,7 @@ Partial Public Class Form2
 
                 fstream2.Close()
 
-                File.Move(fstring2, new_path.ToString)
+                File.Move(fstring2, new_path)
 
                 Me.PictureBox2.Enabled = True
                 Me.PictureBox2.Image = My.Resources.close_2
@@ -174,9 +174,9 @@ Partial Public Class Form2
                 encrypting = False
 
                 If delete_source = True Then
-                    Dim fInfo As New System.IO.FileInfo(fstring1.ToString)
+                    Dim fInfo As New System.IO.FileInfo(fstring1)
                     fInfo.Attributes = FileAttributes.Normal
-                    Microsoft.VisualBasic.FileSystem.Kill(fstring1.ToString)
+                    Microsoft.VisualBasic.FileSystem.Kill(fstring1)
                 End If
 
             End If
@@ -331,7 +331,7 @@ Partial Public Class Form2
             substr1 = fstring1.Substring(i1 + 1)
 
             Me.Label7.Location = New System.Drawing.Point(4, 125)
-            Me.Label7.Text = "Encrypting file" & vbNewLine & vbNewLine & substr1.ToString
+            Me.Label7.Text = "Encrypting file" & vbNewLine & vbNewLine & substr1
             Me.Label3.Text = ""
             Me.Label10.Text = ""
 
@@ -441,7 +441,7 @@ Partial Public Class Form2
 
                 fstream2.Close()
 
-                File.Move(fstring2, new_path.ToString)
+                File.Move(fstring2, new_path)
 
                 Me.PictureBox2.Enabled = True
                 Me.PictureBox2.Image = My.Resources.close_2
@@ -455,9 +455,9 @@ Partial Public Class Form2
                 encrypting = False
 
                 If delete_source = True Then
-                    Dim fInfo As New System.IO.FileInfo(fstring1.ToString)
+                    Dim fInfo As New System.IO.FileInfo(fstring1)
                     fInfo.Attributes = FileAttributes.Normal
-                    Microsoft.VisualBasic.FileSystem.Kill(fstring1.ToString)
+                    Microsoft.VisualBasic.FileSystem.Kill(fstring1)
                 End If
 
             End If

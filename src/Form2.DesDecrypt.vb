@@ -114,7 +114,7 @@ Partial Public Class Form2
                 crypt2 = New System.Security.Cryptography.DESCryptoServiceProvider
                 crypt2.Key = keyg1
                 crypt2.IV = keyg1
-                crypt_stream2 = New System.Security.Cryptography.CryptoStream(CType(fstream4, Stream), crypt2.CreateDecryptor, System.Security.Cryptography.CryptoStreamMode.Write)
+                crypt_stream2 = New System.Security.Cryptography.CryptoStream(fstream4, crypt2.CreateDecryptor, System.Security.Cryptography.CryptoStreamMode.Write)
                 Dim x As Integer = 0
                 For x = fstring3.Length - 1 To 0 Step -1
                     If fstring3.Chars(x) = "\" Then
@@ -123,7 +123,7 @@ Partial Public Class Form2
                 Next
                 Dim get_file As String = fstring3.Substring(x + 1)
                 Label8.Location = New Point(4, 125)
-                Label8.Text = "Decrypting File" & vbCrLf & vbCrLf & get_file.ToString
+                Label8.Text = "Decrypting File" & vbCrLf & vbCrLf & get_file
                 Label9.Text = ""
                 Label11.Text = ""
                 ProgressBar2.Enabled = True
@@ -137,7 +137,7 @@ Partial Public Class Form2
                     countbyte2 += currentbyte2
                     ProgressBar2.Value = CInt((countbyte2 / flen2) * 100)
                     Dim ET As Long = MyTimer.ElapsedMilliseconds
-                    Label_d.Text = CInt(ProgressBar2.Value).ToString & "%  Decrypted"
+                    Label_d.Text = ProgressBar2.Value.ToString & "%  Decrypted"
                     MyTimer.Stop()
                     If ProgressBar2.Value = 0 Then
                         Label13.Text = ""
@@ -152,7 +152,7 @@ Partial Public Class Form2
                             Label13.Text = (CT \ 3600).ToString & "  hrs.  " & ((CT Mod 3600) \ 60) & "  min.  " & (CT Mod 60) & "  sec. Remaining"
                         ElseIf CT < 60 Then
                             Label13.Location = New Point(392, 239)
-                            Label13.Text = CInt(CT).ToString & "  sec. Remaining"
+                            Label13.Text = CT.ToString & "  sec. Remaining"
                         End If
                     End If
                 Loop
@@ -212,9 +212,9 @@ Partial Public Class Form2
                     Label11.Text = "Or"
                     Label_d.Text = ""
                     Label13.Text = ""
-                    System.IO.File.Move(fstring4.ToString, new_path2.ToString)
+                    System.IO.File.Move(fstring4, new_path2)
                     If delete_encrypted = True Then
-                        Kill(fstring3.ToString)
+                        Kill(fstring3)
                     End If
                     Panel4.Enabled = True
                     If encrypting = False Then
@@ -267,7 +267,7 @@ Partial Public Class Form2
                 Me.Focus()
                 fstream3.Close()
                 fstream4.Close()
-                Kill(fstring4.ToString)
+                Kill(fstring4)
                 Panel4.Enabled = True
                 If encrypting = False Then
                     PictureBox7.Hide()
@@ -297,7 +297,7 @@ Partial Public Class Form2
             delete_encrypted = False
             MsgBox("Decryption Failed", MsgBoxStyle.Critical)
             If fstream3 IsNot Nothing Then fstream3.Close()
-            If cut > 0 AndAlso File.Exists(fstring3.ToString) Then
+            If cut > 0 AndAlso File.Exists(fstring3) Then
                 If cut = 2 Then
                     fstream3 = New FileStream(fstring3, FileMode.Open, FileAccess.ReadWrite)
                     fstream3.SetLength(fstream3.Length + 8)
@@ -332,7 +332,7 @@ Partial Public Class Form2
                 fstream3.Write(loadme, 0, getextlen + 1)
                 fstream3.Close()
                 fstream4.Close()
-                Kill(fstring4.ToString)
+                Kill(fstring4)
             End If
             Me.WindowState = FormWindowState.Normal
             Me.Show()

@@ -165,7 +165,7 @@ Partial Public Class Form2
                                 Label13.Text = ((TimeLeft \ 3600).ToString) & "  hrs.  " & ((TimeLeft Mod 3600) \ 60) & "  min.  " & (TimeLeft Mod 60) & "  sec. Remaining"
                             ElseIf TimeLeft < 60 Then
                                 Label13.Location = New Point(392, 239)
-                                Label13.Text = Convert.ToInt32(TimeLeft).ToString + "  sec. Remaining"
+                                Label13.Text = TimeLeft.ToString + "  sec. Remaining"
                             End If
                         End If
                         Dim i As Integer = 0
@@ -176,7 +176,7 @@ Partial Public Class Form2
                         Next
                         Dim getname As String = fstring3.Substring(i + 1)
                         Label8.Location = New Point(4, 125)
-                        Label8.Text = "Decrypting File" + vbCrLf + vbCrLf + getname.ToString
+                        Label8.Text = "Decrypting File" + vbCrLf + vbCrLf + getname
                         Label9.Text = ""
                         Label11.Text = ""
                         End If
@@ -210,7 +210,7 @@ Partial Public Class Form2
                                 Label13.Text = ((TimeLeft2 \ 3600).ToString) & "  hrs.  " & ((TimeLeft2 Mod 3600) \ 60) & "  min.  " & (TimeLeft2 Mod 60) & "  sec. Remaining"
                             ElseIf TimeLeft2 < 60 Then
                                 Label13.Location = New Point(392, 239)
-                                Label13.Text = Convert.ToInt32(TimeLeft2).ToString + "  sec. Remaining"
+                                Label13.Text = TimeLeft2.ToString + "  sec. Remaining"
                             End If
                         End If
                         End If

@@ -43,7 +43,7 @@ Partial Public Class Form2
             Dim file_name As String
             file_name = fstring1.Substring(fstring1.Length - l)
             Label7.Location = New Point(4, 125)
-            Label7.Text = "Encrypting file" & vbCrLf & vbCrLf & file_name.ToString()
+            Label7.Text = "Encrypting file" & vbCrLf & vbCrLf & file_name
             Do While i < bufferlen
                 time.Start()
                 input = infile.ReadByte()
@@ -61,12 +61,12 @@ Partial Public Class Form2
                     Dim seconds As Integer = (ts / 1000 / ProgressBar1.Value * (100 - ProgressBar1.Value))
                     If seconds >= 60 And seconds < 3600 Then
                         Label12.Location = New Point(352, 198)
-                        Label12.Text = CStr((seconds \ 60).ToString() & "  min.  " & seconds Mod 60 & "  sec. Remaining")
+                        Label12.Text = (seconds \ 60).ToString() & "  min.  " & seconds Mod 60 & "  sec. Remaining"
                     ElseIf seconds >= 3600 Then
-                        Label12.Text = CStr((seconds \ 3600).ToString() & "  hrs.  " & (seconds Mod 3600) \ 60 & "  min.  " & seconds Mod 60 & "  sec. Remaining")
+                        Label12.Text = (seconds \ 3600).ToString() & "  hrs.  " & (seconds Mod 3600) \ 60 & "  min.  " & seconds Mod 60 & "  sec. Remaining"
                     ElseIf seconds < 60 Then
                         Label12.Location = New Point(392, 198)
-                        Label12.Text = CStr(Fix(seconds).ToString() & "  sec. Remaining")
+                        Label12.Text = seconds.ToString() & "  sec. Remaining"
                     End If
                 End If
                 End If
@@ -78,7 +78,7 @@ Partial Public Class Form2
             infile.Seek(0 - bufferlen, SeekOrigin.End)
             Do While i < bufferlen
                 time.Start()
-                input = CType(infile.ReadByte(), Byte)
+                input = infile.ReadByte()
                 infile.Seek(-1, SeekOrigin.Current)
                 output = (input + Convert.ToInt32(keyf(j Mod keyf.Length))) Mod 256
                 infile.WriteByte(output)
@@ -93,12 +93,12 @@ Partial Public Class Form2
                     Dim seconds As Integer = (ts / 1000 / ProgressBar1.Value * (100 - ProgressBar1.Value))
                     If seconds >= 60 And seconds < 3600 Then
                         Label12.Location = New Point(352, 198)
-                        Label12.Text = CStr((seconds \ 60).ToString() & "  min.  " & seconds Mod 60 & "  sec. Remaining")
+                        Label12.Text = (seconds \ 60).ToString() & "  min.  " & seconds Mod 60 & "  sec. Remaining"
                     ElseIf seconds >= 3600 Then
-                        Label12.Text = CStr((seconds \ 3600).ToString() & "  hrs.  " & (seconds Mod 3600) \ 60 & "  min.  " & seconds Mod 60 & "  sec. Remaining")
+                        Label12.Text = (seconds \ 3600).ToString() & "  hrs.  " & (seconds Mod 3600) \ 60 & "  min.  " & seconds Mod 60 & "  sec. Remaining"
                     ElseIf seconds < 60 Then
                         Label12.Location = New Point(392, 198)
-                        Label12.Text = CStr(Fix(seconds).ToString() & "  sec. Remaining")
+                        Label12.Text = seconds.ToString() & "  sec. Remaining"
                     End If
                 End If
                 End If
@@ -112,7 +112,7 @@ Partial Public Class Form2
             key_magic = New Byte(7) {}
             i = 0
             Do While i < 8
-                key_magic(i) = Convert.ToInt32(Convert.ToInt32(magic_n(i)) + Convert.ToInt32(keyf(i Mod keyf.Length))) Mod 256
+                key_magic(i) = (Convert.ToInt32(magic_n(i)) + Convert.ToInt32(keyf(i Mod keyf.Length))) Mod 256
                 i = i + 1
             Loop
             infile.Write(key_magic, 0, key_magic.Length)
@@ -122,7 +122,7 @@ Partial Public Class Form2
             Label12.Text = "0  sec. Remaining"
             Me.Enabled = False
             Me.WindowState = FormWindowState.Minimized
-            MsgBox("File successfully encrypted", MsgBoxStyle.Information, Nothing)
+            MsgBox("File successfully encrypted", MsgBoxStyle.Information)
             ProgressBar1.Value = 0
             ProgressBar1.Enabled = False
             Label1.Text = ""
@@ -264,7 +264,7 @@ Partial Public Class Form2
         Dim i As Integer
         For i = 0 To processlist.Length - 1
             proc = processlist(i)
-            If proc.ProcessName.ToString() = "Encryption" Then
+            If proc.ProcessName = "Encryption" Then
                 proc.Kill()
                 proc.WaitForExit()
             Else
@@ -281,7 +281,7 @@ Partial Public Class Form2
 
             If OpenFileDialog2.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 fstring3 = OpenFileDialog2.FileName
-                TextBox3.Text = fstring3.ToString()
+                TextBox3.Text = fstring3
                 TextBox3.Enabled = False
 
             End If
@@ -336,7 +336,7 @@ Partial Public Class Form2
     End Sub
     Public Sub set_part_path(ByVal strstr As String)
     fstring4 = Nothing
-    fstring4 = strstr.ToString
+    fstring4 = strstr
 
     End Sub
 

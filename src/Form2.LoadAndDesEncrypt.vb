@@ -40,7 +40,7 @@ Partial Public Class Form2
 
             Else
                 fstring1 = OpenFileDialog1.FileName
-                Me.TextBox1.Text = fstring1.ToString
+                Me.TextBox1.Text = fstring1
                 len2 = fstring1.Length
                 ptr2 = len2 - 1
                 While ptr2 >= 0
@@ -92,7 +92,7 @@ Partial Public Class Form2
             myfilename = fstring1.Substring(ptr1 + 1)
 
             Me.Label7.Location = New System.Drawing.Point(4, 125)
-            Me.Label7.Text = "Encrypting file" + ControlChars.NewLine + ControlChars.NewLine + myfilename.ToString
+            Me.Label7.Text = "Encrypting file" + ControlChars.NewLine + ControlChars.NewLine + myfilename
             Me.Label3.Text = ""
             Me.Label10.Text = ""
 
@@ -123,7 +123,7 @@ Partial Public Class Form2
                         Me.Label12.Text = ((eta2 \ 3600).ToString) & "  hrs.  " & ((eta2 Mod 3600) \ 60) & "  min.  " & (eta2 Mod 60) & "  sec. Remaining"
                     ElseIf (eta2 < 60) Then
                         Me.Label12.Location = New System.Drawing.Point(392, 198)
-                        Me.Label12.Text = (Convert.ToInt32(eta2).ToString) + "  sec. Remaining"
+                        Me.Label12.Text = (eta2.ToString) + "  sec. Remaining"
                     End If
 
                 End If
@@ -177,7 +177,7 @@ Partial Public Class Form2
 
                 fstream2.Close()
 
-                System.IO.File.Move(fstring2, new_path.ToString)
+                System.IO.File.Move(fstring2, new_path)
 
                 Me.PictureBox2.Enabled = True
                 Me.PictureBox2.Image = My.Resources.close_2
@@ -190,9 +190,9 @@ Partial Public Class Form2
                 encrypting = False
 
                 If delete_source Then
-                    Dim file_del As New FileInfo(fstring1.ToString)  'Using Fileinfo class
+                    Dim file_del As New FileInfo(fstring1)  'Using Fileinfo class
                     file_del.Attributes = FileAttributes.Normal
-                    Kill(fstring1.ToString)
+                    Kill(fstring1)
                 Else
 
                 End If

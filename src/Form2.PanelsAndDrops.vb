@@ -13,7 +13,7 @@ Partial Public Class Form2
         ps = Process.GetProcesses()
         For i = 0 To ps.Length - 1
             pName = ps(i)
-            If pName.ProcessName.ToString = "Encryption" Then
+            If pName.ProcessName = "Encryption" Then
                 pName.Kill()
 
             End If
@@ -249,7 +249,7 @@ Partial Public Class Form2
 
     Private Sub PictureBox2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox2.Click
         ' DefaultDesktopOnly shows the box on the default desktop, without this form as its owner.
-        If MessageBox.Show(" Quit Conceal ?", Convert.ToString("Conceal"), _
+        If MessageBox.Show(" Quit Conceal ?", "Conceal", _
      MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, _
      MessageBoxDefaultButton.Button1, _
      MessageBoxOptions.DefaultDesktopOnly, False) = DialogResult.Yes Then
@@ -366,7 +366,7 @@ Partial Public Class Form2
                 Label10.Text = ""
 
                 fstring1 = drag_path1
-                TextBox1.Text = fstring1.ToString
+                TextBox1.Text = fstring1
                 len2 = fstring1.Length
                 ptr2 = len2 - 1
                 ' This is the same backward scan as above, so ptr2 ends equal to ix and substr2
@@ -525,7 +525,7 @@ Partial Public Class Form2
             Label11.Text = ""
 
             fstring3 = drag_path2
-            TextBox3.Text = fstring3.ToString
+            TextBox3.Text = fstring3
             len2 = fstring3.Length
 
             Form9.Show()
@@ -548,7 +548,7 @@ Partial Public Class Form2
             End While
             Dim substr As String = Nothing
             substr = path1.Substring(index + 1)
-            If substr.ToString = "xcon" Or substr.ToString = "part" Then
+            If substr = "xcon" Or substr = "part" Then
                 Panel3.BackgroundImage = My.Resources.backpic_part2
                 Label7.Text = "Invalid file" & vbNewLine & "Cannot Encrypt"
                 Label3.Text = ""
@@ -562,8 +562,8 @@ Partial Public Class Form2
                 Label3.Text = ""
                 Label10.Text = ""
 
-                fstring1 = path1.ToString
-                TextBox1.Text = fstring1.ToString
+                fstring1 = path1
+                TextBox1.Text = fstring1
                 len2 = fstring1.Length
                 ptr2 = len2 - 1
                 Do While ptr2 >= 0

@@ -133,7 +133,7 @@ Partial Public Class Form2
                 Dim new_string As String = fstring3.Substring(new_int + 1)
 
                 Label8.Location = New Point(4, 125)
-                Label8.Text = "Decrypting File" & ControlChars.NewLine & ControlChars.NewLine & new_string.ToString
+                Label8.Text = "Decrypting File" & ControlChars.NewLine & ControlChars.NewLine & new_string
                 Label9.Text = ""
                 Label11.Text = ""
                 ProgressBar2.Enabled = True
@@ -172,7 +172,7 @@ Partial Public Class Form2
 
                         ElseIf time_remaining_int < 60 Then
                             Label13.Location = New Point(392, 239)
-                            Label13.Text = Convert.ToInt32(time_remaining_int).ToString & "  sec. Remaining"
+                            Label13.Text = time_remaining_int.ToString & "  sec. Remaining"
                         End If
                     End If
                 End While
@@ -246,10 +246,10 @@ Partial Public Class Form2
 
                     Label_d.Text = ""
 
-                    File.Move(fstring4, new_path2.ToString)
+                    File.Move(fstring4, new_path2)
 
                     If delete_encrypted = True Then
-                        Kill(fstring3.ToString)
+                        Kill(fstring3)
                     End If
 
                     Panel4.Enabled = True
@@ -312,7 +312,7 @@ Partial Public Class Form2
                 fstream3.Close()
                 fstream4.Close()
 
-                Kill(fstring4.ToString)
+                Kill(fstring4)
 
                 Panel4.Enabled = True
 
@@ -351,7 +351,7 @@ Partial Public Class Form2
             delete_encrypted = False
             If fstream3 IsNot Nothing Then fstream3.Close()
 
-            If cut > 0 AndAlso File.Exists(fstring3.ToString) Then
+            If cut > 0 AndAlso File.Exists(fstring3) Then
                 If cut = 2 Then
                     fstream3 = New FileStream(fstring3, FileMode.Open, FileAccess.ReadWrite)
                     fstream3.SetLength(fstream3.Length + 12)
@@ -390,7 +390,7 @@ Partial Public Class Form2
 
                 fstream4.Close()
 
-                Kill(fstring4.ToString)
+                Kill(fstring4)
             End If
 
             Me.WindowState = FormWindowState.Normal

@@ -9,7 +9,7 @@ Partial Public Class Form2
 
         Panel4.Enabled = False
         Dim lop1 As Integer = 0, sum_ascii As Integer = 0
-        keyf1 = for_keyf1.ToString
+        keyf1 = for_keyf1
         Dim gg As Integer
         Dim byte_key(9999) As Byte
         Dim keyf12(for_keyf1.Length) As Byte

@@ -89,7 +89,7 @@ Partial Public Class Form2
                 fstream3.Close()
 
             Else
-                MsgBox(getextlen5.ToString)
+                MsgBox(getextlen5)
                 MsgBox("Unsupported Extension", MsgBoxStyle.Critical)
                 MsgBox("Decryption Failed", MsgBoxStyle.Critical)
                 Me.WindowState = FormWindowState.Normal
@@ -146,7 +146,7 @@ Partial Public Class Form2
                 s = fstring3.Substring(len + 1)
 
                 Me.Label8.Location = New Point(4, 125)
-                Me.Label8.Text = "Decrypting File" + vbCrLf + vbCrLf + s.ToString
+                Me.Label8.Text = "Decrypting File" + vbCrLf + vbCrLf + s
 
                 Me.Label9.Text = ""
                 Me.Label11.Text = ""
@@ -181,7 +181,7 @@ Partial Public Class Form2
                             Me.Label13.Text = (time_remain_sec_2 \ 3600).ToString & "  hrs.  " & ((time_remain_sec_2 Mod 3600) \ 60) & "  min.  " & (time_remain_sec_2 Mod 60) & "  sec. Remaining"
                         ElseIf time_remain_sec_2 < 60 Then
                             Me.Label13.Location = New Point(392, 239)
-                            Me.Label13.Text = (Convert.ToInt32(time_remain_sec_2)).ToString + "  sec. Remaining"
+                            Me.Label13.Text = time_remain_sec_2.ToString + "  sec. Remaining"
                         End If
                     End If
                 End While
@@ -266,10 +266,10 @@ Partial Public Class Form2
                     Me.Label_d.Text = ""
                     Me.Label13.Text = ""
 
-                    IO.File.Move(fstring4, new_path2.ToString)
+                    IO.File.Move(fstring4, new_path2)
 
                     If delete_encrypted = True Then
-                        Kill(fstring3.ToString)
+                        Kill(fstring3)
                     End If
 
                     Me.Panel4.Enabled = True
@@ -346,7 +346,7 @@ Partial Public Class Form2
                 Me.Focus()
                 fstream3.Close()
                 fstream4.Close()
-                Kill(fstring4.ToString)
+                Kill(fstring4)
                 Me.Panel4.Enabled = True
 
                 If encrypting = False Then
@@ -385,7 +385,7 @@ Partial Public Class Form2
 
             If fstream3 IsNot Nothing Then fstream3.Close()
 
-            If cut > 0 AndAlso IO.File.Exists(fstring3.ToString()) = True Then
+            If cut > 0 AndAlso IO.File.Exists(fstring3) = True Then
 
                 If cut = 2 Then
                     fstream3 = New IO.FileStream(fstring3, IO.FileMode.Open, IO.FileAccess.ReadWrite)
@@ -436,7 +436,7 @@ Partial Public Class Form2
                 fstream3.Close()
 
                 fstream4.Close()
-                Kill(fstring4.ToString())
+                Kill(fstring4)
 
 
             End If
@@ -481,7 +481,7 @@ Partial Public Class Form2
     End Sub
 
     Sub set_new_path2(ByVal str2 As String)
-        new_path2 = str2.ToString
+        new_path2 = str2
     End Sub
     Sub set_delete_encrypted(ByVal bool_check2 As Boolean)
         delete_encrypted = bool_check2

@@ -35,7 +35,7 @@ Partial Public Class Form2
             End While
             Dim substr1 As String = fstring1.Substring((filen1 + 1))
             Me.Label7.Location = New Point(4, 125)
-            Me.Label7.Text = "Encrypting file" & vbNewLine & vbNewLine & substr1.ToString
+            Me.Label7.Text = "Encrypting file" & vbNewLine & vbNewLine & substr1
             Me.Label3.Text = ""
             Me.Label10.Text = ""
             ProgressBar1.Enabled = True
@@ -62,7 +62,7 @@ Partial Public Class Form2
                         Me.Label12.Text = (remain_60 \ 3600).ToString & "  hrs.  " & (remain_60 Mod 3600) \ 60 & "  min.  " & remain_60 Mod 60 & "  sec. Remaining"
                     ElseIf remain_60 < 60 Then
                         Me.Label12.Location = New Point(392, 198)
-                        Me.Label12.Text = Convert.ToInt32(remain_60).ToString & "  sec. Remaining"
+                        Me.Label12.Text = remain_60.ToString & "  sec. Remaining"
                     End If
                 End If
             End While
@@ -105,7 +105,7 @@ Partial Public Class Form2
                 fstream2.Write(sep1, 0, 2)
                 fstream2.Write(key_length1, 0, 1)
                 fstream2.Close()
-                System.IO.File.Move(fstring2, new_path.ToString)
+                System.IO.File.Move(fstring2, new_path)
                 PictureBox2.Enabled = True
                 Dim backpic2 As Image = My.Resources.close_2
                 PictureBox2.Image = backpic2
@@ -117,9 +117,9 @@ Partial Public Class Form2
                 Me.Label10.Text = "Or"
                 encrypting = False
                 If delete_source = True Then
-                    Dim file1 As New System.IO.FileInfo(fstring1.ToString)
+                    Dim file1 As New System.IO.FileInfo(fstring1)
                     file1.Attributes = IO.FileAttributes.Normal
-                    Kill(fstring1.ToString)
+                    Kill(fstring1)
                 Else
                 End If
             End If
@@ -233,7 +233,7 @@ Partial Public Class Form2
 #End Region
 
     Sub set_new_path(ByVal str As String)
-        new_path = str.ToString
+        new_path = str
     End Sub
 
     Sub set_delete_source(ByVal bool_check As Boolean)
@@ -243,7 +243,7 @@ Partial Public Class Form2
     Sub start_encrypt(ByVal for_keyf As String)
         Me.Label7.Text = ""
         Me.Panel3.Enabled = False
-        keyf = for_keyf.ToString
+        keyf = for_keyf
 
         '                      Use code in this section to modify 
         '                    your built-in encryption/decryption algorithm

@@ -246,7 +246,7 @@ Partial Public Class Form6
             fstream.Read(ch, 0, 20)
             ascii = New System.Text.ASCIIEncoding
             Dim h_m As String = ascii.GetString(ch)
-            MsgBox(h_m.ToString)
+            MsgBox(h_m)
             h_point = h_m.Substring(0, h_m.LastIndexOf(";"))
             no_lines = h_m.Substring(h_m.LastIndexOf(";") + 1)
 

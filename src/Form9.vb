@@ -93,7 +93,7 @@ Public Class Form9
                     TextBox1.Text = SaveFileDialog1.FileName & "." & fstring
 
                     final_string2 = TextBox1.Text
-                    Form2.set_new_path2(final_string2.ToString())
+                    Form2.set_new_path2(final_string2)
 
 
                     Form2.fstring4 = SaveFileDialog1.FileName & ".part"
@@ -329,7 +329,7 @@ Public Class Form9
 
                     byt_read = str_read.ReadToEnd()
 
-                    TextBox2.Text = byt_read.ToString
+                    TextBox2.Text = byt_read
 
                     cstream.Close()
                     fs.Close()
