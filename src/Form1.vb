@@ -320,60 +320,42 @@ Public Class Form1
     End Sub
 
     Private Sub Button2_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Button2.MouseMove
-        Dim img As Image
-        img = My.Resources.b1_2
-        Button2.BackgroundImage = img
+        Button2.BackgroundImage = My.Resources.b1_2
     End Sub
 
     Private Sub Button2_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.MouseLeave
-        Dim img As Image
-        img = My.Resources.b1_1
-        Button2.BackgroundImage = img
+        Button2.BackgroundImage = My.Resources.b1_1
     End Sub
 
     Private Sub Button2_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Button2.MouseClick
     End Sub
 
     Private Sub Button2_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Button2.MouseDown
-        Dim img As Image
-        img = My.Resources.b1_3
-        Button2.BackgroundImage = img
+        Button2.BackgroundImage = My.Resources.b1_3
     End Sub
 
     Private Sub Button3_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Button3.MouseMove
-        Dim img As Image
-        img = My.Resources.b2_2
-        Button3.BackgroundImage = img
+        Button3.BackgroundImage = My.Resources.b2_2
     End Sub
 
     Private Sub Button3_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.MouseLeave
-        Dim img As Image
-        img = My.Resources.b2_1
-        Button3.BackgroundImage = img
+        Button3.BackgroundImage = My.Resources.b2_1
     End Sub
 
     Private Sub Button3_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Button3.MouseDown
-        Dim img As Image
-        img = My.Resources.b2_3
-        Button3.BackgroundImage = img
+        Button3.BackgroundImage = My.Resources.b2_3
     End Sub
 
     Private Sub Button1_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Button1.MouseMove
-        Dim img As Image
-        img = My.Resources.b3_2
-        Button1.BackgroundImage = img
+        Button1.BackgroundImage = My.Resources.b3_2
     End Sub
 
     Private Sub Button1_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.MouseLeave
-        Dim img As Image
-        img = My.Resources.b3_1
-        Button1.BackgroundImage = img
+        Button1.BackgroundImage = My.Resources.b3_1
     End Sub
 
     Private Sub Button1_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Button1.MouseDown
-        Dim img As Image
-        img = My.Resources.b3_3
-        Button1.BackgroundImage = img
+        Button1.BackgroundImage = My.Resources.b3_3
     End Sub
 
     Private Sub RichTextBox1_VScroll(ByVal sender As Object, ByVal e As System.EventArgs) Handles RichTextBox1.VScroll

@@ -130,8 +130,7 @@ Partial Public Class Form2
                         fstream2.Close()
                         System.IO.File.Delete(fstring2)
                         PictureBox2.Enabled = True
-                        Dim img As Image = My.Resources.close_2
-                        PictureBox2.Image = img
+                        PictureBox2.Image = My.Resources.close_2
                         Panel3.Enabled = True
                         Panel3.BackgroundImage = My.Resources.backpic2
                         ' Restores the idle prompt so a new encryption can be started from Panel3.
@@ -146,8 +145,7 @@ Partial Public Class Form2
                         fstream2.Close()
                         System.IO.File.Delete(fstring2)
                         PictureBox2.Enabled = True
-                        Dim img As Image = My.Resources.close_2
-                        PictureBox2.Image = img
+                        PictureBox2.Image = My.Resources.close_2
                         Panel3.Enabled = True
                         Panel3.BackgroundImage = My.Resources.backpic2
                         Label7.Location = New Point(32, 132)
@@ -161,8 +159,7 @@ Partial Public Class Form2
                         fstream2.Close()
                         System.IO.File.Delete(fstring2)
                         PictureBox2.Enabled = True
-                        Dim img As Image = My.Resources.close_2
-                        PictureBox2.Image = img
+                        PictureBox2.Image = My.Resources.close_2
                         Panel3.Enabled = True
                         Panel3.BackgroundImage = My.Resources.backpic2
                         Label7.Location = New Point(32, 132)
@@ -176,8 +173,7 @@ Partial Public Class Form2
                         fstream2.Close()
                         System.IO.File.Delete(fstring2)
                         PictureBox2.Enabled = True
-                        Dim img As Image = My.Resources.close_2
-                        PictureBox2.Image = img
+                        PictureBox2.Image = My.Resources.close_2
                         Panel3.Enabled = True
                         Panel3.BackgroundImage = My.Resources.backpic2
                         Label7.Location = New Point(32, 132)
@@ -268,14 +264,12 @@ Partial Public Class Form2
 
 
     Private Sub PictureBox7_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox7.MouseMove
-        Dim img As Image = My.Resources.close_final_disable_over
-        PictureBox7.Image = img
+        PictureBox7.Image = My.Resources.close_final_disable_over
     End Sub
 
 
     Private Sub PictureBox7_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox7.MouseLeave
-        Dim img As Image = My.Resources.close_final_disable
-        PictureBox7.Image = img
+        PictureBox7.Image = My.Resources.close_final_disable
     End Sub
 
 

@@ -12,7 +12,6 @@ Partial Public Class Form2
             PictureBox7.Show()
             PictureBox7.Enabled = False
             PictureBox2.Enabled = False
-            Dim close13 As Image = My.Resources.Resources.close_final_disable
             ProgressBar2.Value = 0
             Dim stream1 As New FileStream(fstring3, FileMode.Open, FileAccess.ReadWrite)
             If getextlen2 = 1 Then
@@ -83,12 +82,11 @@ Partial Public Class Form2
                 stream1.Close()
                 MsgBox("Unsupported Extension", MsgBoxStyle.Critical)
                 PictureBox2.Enabled = True
-                Dim close6 As Image = My.Resources.Resources.close_2
-                PictureBox2.Image = close6
+                PictureBox2.Image = My.Resources.close_2
                 MsgBox("Decryption Failed", MsgBoxStyle.Critical)
                 ProgressBar2.Value = 0
                 Label_d.Text = ""
-                Panel4.BackgroundImage = My.Resources.Resources.backpic
+                Panel4.BackgroundImage = My.Resources.backpic
                 Me.WindowState = FormWindowState.Normal
                 Me.Show()
                 Me.Focus()
@@ -230,7 +228,7 @@ Partial Public Class Form2
                     ProgressBar2.Enabled = False
                     Label_d.Text = ""
                     Label13.Text = ""
-                    Panel4.BackgroundImage = My.Resources.Resources.backpic
+                    Panel4.BackgroundImage = My.Resources.backpic
 
                     Me.Enabled = True
                     Me.WindowState = FormWindowState.Normal
@@ -270,14 +268,12 @@ Partial Public Class Form2
                         PictureBox7.Hide()
                         PictureBox7.Enabled = False
                         PictureBox2.Enabled = True
-                        Dim close As Image = My.Resources.Resources.close_2
-                        PictureBox2.Image = close
+                        PictureBox2.Image = My.Resources.close_2
                     Else
                         PictureBox7.Show()
                         PictureBox7.Enabled = True
                         PictureBox2.Enabled = False
-                        Dim close14 As Image = My.Resources.Resources.close_final_disable
-                        PictureBox2.Image = close14
+                        PictureBox2.Image = My.Resources.close_final_disable
                     End If
                     decrypting = False
                     bool_fast = False
@@ -316,19 +312,17 @@ Partial Public Class Form2
                     PictureBox7.Hide()
                     PictureBox7.Enabled = False
                     PictureBox2.Enabled = True
-                    Dim close As Image = My.Resources.Resources.close_2
-                    PictureBox2.Image = close
+                    PictureBox2.Image = My.Resources.close_2
                 Else
                     PictureBox7.Show()
                     PictureBox7.Enabled = True
                     PictureBox2.Enabled = False
-                    Dim close14 As Image = My.Resources.Resources.close_final_disable
-                    PictureBox2.Image = close14
+                    PictureBox2.Image = My.Resources.close_final_disable
                 End If
                 Me.WindowState = FormWindowState.Normal
                 Me.Show()
                 Me.Focus()
-                Panel4.BackgroundImage = My.Resources.Resources.backpic
+                Panel4.BackgroundImage = My.Resources.backpic
                 Label8.Location = New Point(4, 145)
                 Label8.Text = "Double click or Drag here to start Decrypting"
                 Label9.Text = "Double Click"
@@ -378,19 +372,17 @@ Partial Public Class Form2
             ProgressBar2.Enabled = False
             Label_d.Text = ""
             Label13.Text = ""
-            Panel4.BackgroundImage = My.Resources.Resources.backpic
+            Panel4.BackgroundImage = My.Resources.backpic
             If (encrypting = False) Then
                 PictureBox7.Hide()
                 PictureBox7.Enabled = False
                 PictureBox2.Enabled = True
-                Dim close As Image = My.Resources.Resources.close_2
-                PictureBox2.Image = close
+                PictureBox2.Image = My.Resources.close_2
             Else
                 PictureBox7.Show()
                 PictureBox7.Enabled = True
                 PictureBox2.Enabled = False
-                Dim close14 As Image = My.Resources.Resources.close_final_disable
-                PictureBox2.Image = close14
+                PictureBox2.Image = My.Resources.close_final_disable
             End If
             Me.WindowState = FormWindowState.Normal
             Me.Show()

@@ -8,8 +8,7 @@ Partial Public Class Form2
             encrypting = True
             PictureBox2.Enabled = True
             PictureBox2.Hide()
-            Dim close_disable As Image = My.Resources.close_final_disable
-            PictureBox7.Image = close_disable
+            PictureBox7.Image = My.Resources.close_final_disable
             ProgressBar1.Value = 0
             PictureBox7.Show()
             PictureBox7.Enabled = False
@@ -179,8 +178,7 @@ Partial Public Class Form2
             PictureBox2.Show()
             PictureBox7.Hide()
             PictureBox2.Enabled = True
-            Dim close_close As Image = My.Resources.close_2
-            PictureBox2.Image = close_close
+            PictureBox2.Image = My.Resources.close_2
             Panel3.Enabled = True
             Panel3.BackgroundImage = My.Resources.backpic2
             Label7.Location = New Point(4, 145)
@@ -198,8 +196,7 @@ Partial Public Class Form2
             Panel3.Enabled = True
             Panel3.BackgroundImage = My.Resources.backpic2
             PictureBox2.Enabled = True
-            Dim close_close As Image = My.Resources.close_2
-            PictureBox2.Image = close_close
+            PictureBox2.Image = My.Resources.close_2
             Label7.Location = New Point(4, 145)
             Label7.Text = "Double click or Drag here to start Encrypting"
             Label3.Text = "Double Click"
@@ -220,8 +217,7 @@ Partial Public Class Form2
             Panel3.Enabled = True
             Panel3.BackgroundImage = My.Resources.backpic2
             PictureBox2.Enabled = True
-            Dim close_close As Image = My.Resources.close_2
-            PictureBox2.Image = close_close
+            PictureBox2.Image = My.Resources.close_2
             PictureBox7.Hide()
             Label7.Location = New Point(4, 145)
             Label7.Text = "Double click or Drag here to start Encrypting"
@@ -245,8 +241,7 @@ Partial Public Class Form2
             Panel3.Enabled = True
             Panel3.BackgroundImage = My.Resources.backpic2
             PictureBox2.Enabled = True
-            Dim close_close As Image = My.Resources.close_2
-            PictureBox2.Image = close_close
+            PictureBox2.Image = My.Resources.close_2
             Label7.Location = New Point(4, 145)
             Label7.Text = "Double click or Drag here to start Encrypting"
             Label3.Text = "Double Click"

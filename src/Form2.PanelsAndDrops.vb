@@ -237,9 +237,7 @@ Partial Public Class Form2
 
 
     Private Sub PictureBox1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox1.Click
-        Dim image As Drawing.Image
-        image = My.Resources.minimize_click
-        PictureBox1.Image = image
+        PictureBox1.Image = My.Resources.minimize_click
         Me.WindowState = FormWindowState.Minimized
         ' The side panels are separate top-level forms, so they are hidden explicitly when this
         ' form is minimized.
@@ -265,31 +263,23 @@ Partial Public Class Form2
     End Sub
 
     Private Sub PictureBox2_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox2.MouseMove
-        Dim image As Drawing.Image
-        image = My.Resources.close_over
-        PictureBox2.Image = image
+        PictureBox2.Image = My.Resources.close_over
 
     End Sub
 
     Private Sub PictureBox2_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox2.MouseLeave
-        Dim image As Drawing.Image
-        image = My.Resources.close_2
-        PictureBox2.Image = image
+        PictureBox2.Image = My.Resources.close_2
 
     End Sub
 
 
     Private Sub PictureBox1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseMove
-        Dim image As Drawing.Image
-        image = My.Resources.minimize_over
-        PictureBox1.Image = image
+        PictureBox1.Image = My.Resources.minimize_over
     End Sub
 
     Private Sub PictureBox1_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox1.MouseLeave
 
-        Dim image As Drawing.Image
-        image = My.Resources.minimize_2
-        PictureBox1.Image = image
+        PictureBox1.Image = My.Resources.minimize_2
 
     End Sub
 

@@ -10,8 +10,7 @@ Partial Public Class Form2
             bool_tdes = True
 
             Me.PictureBox2.Enabled = False
-            Dim closeex16 As Image = My.Resources.close_final_disable
-            Me.PictureBox2.Image = closeex16
+            Me.PictureBox2.Image = My.Resources.close_final_disable
 
             Me.PictureBox7.Show()
             Me.PictureBox7.Enabled = True
@@ -99,8 +98,7 @@ Partial Public Class Form2
                 fstream4.Close()
                 Me.Panel4.Enabled = True
                 Me.PictureBox2.Enabled = True
-                Dim closeex16b As Image = My.Resources.close_2
-                Me.PictureBox2.Image = closeex16b
+                Me.PictureBox2.Image = My.Resources.close_2
                 Me.ProgressBar2.Value = 0
                 Me.Label_d.Text = ""
                 Me.Panel4.BackgroundImage = My.Resources.backpic
@@ -277,16 +275,14 @@ Partial Public Class Form2
                         Me.PictureBox7.Hide()
                         Me.PictureBox7.Enabled = False
                         Me.PictureBox2.Enabled = True
-                        Dim closeex16a As Image = My.Resources.close_2
-                        Me.PictureBox2.Image = closeex16a
+                        Me.PictureBox2.Image = My.Resources.close_2
 
                     Else
                         Me.PictureBox7.Show()
                         Me.PictureBox7.Enabled = True
                         Me.PictureBox2.Enabled = False
 
-                        Dim closeex16a As Image = My.Resources.close_final_disable
-                        Me.PictureBox2.Image = closeex16a
+                        Me.PictureBox2.Image = My.Resources.close_final_disable
 
                     End If
 
@@ -353,15 +349,13 @@ Partial Public Class Form2
                     Me.PictureBox7.Hide()
                     Me.PictureBox7.Enabled = False
                     Me.PictureBox2.Enabled = True
-                    Dim closeex16a As Image = My.Resources.close_2
-                    Me.PictureBox2.Image = closeex16a
+                    Me.PictureBox2.Image = My.Resources.close_2
 
                 Else
                     Me.PictureBox7.Show()
                     Me.PictureBox7.Enabled = True
                     Me.PictureBox2.Enabled = False
-                    Dim closeex16a As Image = My.Resources.close_final_disable
-                    Me.PictureBox2.Image = closeex16a
+                    Me.PictureBox2.Image = My.Resources.close_final_disable
 
                 End If
                 Me.ProgressBar2.Value = 0
@@ -452,16 +446,14 @@ Partial Public Class Form2
                 Me.PictureBox7.Enabled = False
                 Me.PictureBox2.Show()
                 Me.PictureBox2.Enabled = True
-                Dim closeex16a As Image = My.Resources.close_2
-                Me.PictureBox2.Image = closeex16a
+                Me.PictureBox2.Image = My.Resources.close_2
 
             Else
                 Me.PictureBox7.Show()
                 Me.PictureBox7.Enabled = True
                 Me.PictureBox2.Show()
                 Me.PictureBox2.Enabled = False
-                Dim closeex16a As Image = My.Resources.close_final_disable
-                Me.PictureBox2.Image = closeex16a
+                Me.PictureBox2.Image = My.Resources.close_final_disable
 
             End If
             Me.ProgressBar2.Value = 0

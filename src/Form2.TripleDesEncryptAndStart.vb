@@ -10,8 +10,7 @@ Partial Public Class Form2
             TextBox2.Enabled = False
             TextBox5.Enabled = False
             PictureBox2.Enabled = False
-            Dim backpic7 As Image = My.Resources.close_final_disable
-            PictureBox2.Image = backpic7
+            PictureBox2.Image = My.Resources.close_final_disable
             PictureBox7.Show()
             PictureBox7.Enabled = True
             countbyte1 = 0
@@ -107,8 +106,7 @@ Partial Public Class Form2
                 fstream2.Close()
                 System.IO.File.Move(fstring2, new_path)
                 PictureBox2.Enabled = True
-                Dim backpic2 As Image = My.Resources.close_2
-                PictureBox2.Image = backpic2
+                PictureBox2.Image = My.Resources.close_2
                 Panel3.Enabled = True
                 Panel3.BackgroundImage = My.Resources.backpic2
                 Me.Label7.Location = New Point(4, 145)
@@ -131,8 +129,7 @@ Partial Public Class Form2
             Me.Focus()
             Panel3.Enabled = True
             PictureBox2.Enabled = True
-            Dim backpic2 As Image = My.Resources.close_2
-            PictureBox2.Image = backpic2
+            PictureBox2.Image = My.Resources.close_2
             Me.Label7.Location = New Point(4, 145)
             Me.Label7.Text = "Double click or Drag here to start Encrypting"
             Me.Label3.Text = "Double Click"
@@ -151,8 +148,7 @@ Partial Public Class Form2
             Me.Focus()
             Panel3.Enabled = True
             PictureBox2.Enabled = True
-            Dim backpic2 As Image = My.Resources.close_2
-            PictureBox2.Image = backpic2
+            PictureBox2.Image = My.Resources.close_2
             Me.Label7.Location = New Point(4, 145)
             Me.Label7.Text = "Double click or Drag here to start Encrypting"
             Me.Label3.Text = "Double Click"
@@ -174,8 +170,7 @@ Partial Public Class Form2
             Me.Focus()
             Panel3.Enabled = True
             PictureBox2.Enabled = True
-            Dim backpic2 As Image = My.Resources.close_2
-            PictureBox2.Image = backpic2
+            PictureBox2.Image = My.Resources.close_2
             Me.Label7.Location = New Point(4, 145)
             Me.Label7.Text = "Double click or Drag here to start Encrypting"
             Me.Label3.Text = "Double Click"
@@ -194,8 +189,7 @@ Partial Public Class Form2
             Me.Focus()
             Panel3.Enabled = True
             PictureBox2.Enabled = True
-            Dim backpic2 As Image = My.Resources.close_2
-            PictureBox2.Image = backpic2
+            PictureBox2.Image = My.Resources.close_2
             Me.Label7.Location = New Point(4, 145)
             Me.Label7.Text = "Double click or Drag here to start Encrypting"
             Me.Label3.Text = "Double Click"
@@ -214,8 +208,7 @@ Partial Public Class Form2
             Me.Focus()
             Panel3.Enabled = True
             PictureBox2.Enabled = True
-            Dim backpic2 As Image = My.Resources.close_2
-            PictureBox2.Image = backpic2
+            PictureBox2.Image = My.Resources.close_2
             Me.Label7.Location = New Point(4, 145)
             Me.Label7.Text = "Double click or Drag here to start Encrypting"
             Me.Label3.Text = "Double Click"
