@@ -145,23 +145,18 @@ Public Class Form1
 
     Public Sub decrypt(ByVal fpath As String)
         Try
-            Dim flag_ex As Boolean = False
-
-            If (flag_ex = False) Then
-                readstream = New FileStream(fpath, IO.FileMode.Open, IO.FileAccess.Read)
-                Dim readed_data As String
-                Dim descry As New DESCryptoServiceProvider
-                descry.Key = keyg1
-                descry.IV = keyg1
-                Dim crypt_stream As New CryptoStream(readstream, descry.CreateDecryptor, CryptoStreamMode.Read)
-                Dim reader As New StreamReader(crypt_stream)
-                readed_data = reader.ReadToEnd()
-                RichTextBox1.Text = readed_data
-                RichTextBox1.Enabled = True
-                crypt_stream.Close()
-                readstream.Close()
-
-            End If
+            readstream = New FileStream(fpath, IO.FileMode.Open, IO.FileAccess.Read)
+            Dim readed_data As String
+            Dim descry As New DESCryptoServiceProvider
+            descry.Key = keyg1
+            descry.IV = keyg1
+            Dim crypt_stream As New CryptoStream(readstream, descry.CreateDecryptor, CryptoStreamMode.Read)
+            Dim reader As New StreamReader(crypt_stream)
+            readed_data = reader.ReadToEnd()
+            RichTextBox1.Text = readed_data
+            RichTextBox1.Enabled = True
+            crypt_stream.Close()
+            readstream.Close()
         Catch ex As Exception
             MsgBox(ex.ToString)
             MsgBox("Invalid Password", MsgBoxStyle.Critical)
@@ -205,17 +200,13 @@ Public Class Form1
         Dim tmp As String = Nothing
         Dim savepath As String = Nothing
         Dim infile As Byte() = Nothing
-        Dim counter_write As Integer = 0
-        Dim cterm As Integer = 0
 
         With SaveFileDialog2
             If SaveFileDialog2.ShowDialog() = DialogResult.OK Then
                 savepath = SaveFileDialog2.FileName
                 outfile = New FileStream(savepath, FileMode.Create, FileAccess.Write)
                 tmp = RichTextBox1.Rtf
-                For counter_write = 0 To tmp.Length
-                    infile = Encoding.ASCII.GetBytes(tmp)
-                Next
+                infile = Encoding.ASCII.GetBytes(tmp)
                 outfile.Write(infile, 0, infile.Length)
                 MsgBox("File successfully saved", MsgBoxStyle.Information)
                 outfile.Close()

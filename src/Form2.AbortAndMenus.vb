@@ -1,10 +1,6 @@
-Imports System.Runtime.InteropServices.Marshal
-Imports System.Array
-Imports System.Object
 Imports System.Security.Cryptography
 Imports System.Text
 Imports System.IO
-Imports System.Drawing.Imaging
 
 Partial Public Class Form2
     Inherits System.Windows.Forms.Form

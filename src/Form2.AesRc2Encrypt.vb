@@ -145,9 +145,6 @@ Partial Public Class Form2
                 Dim flag As Byte()
                 Dim file_num As Byte()
 
-                ReDim filena(substr2.Length)
-                ReDim file_num(1)
-                ReDim flag(2)
 
                 flag = Encoding.ASCII.GetBytes("a#")
 
@@ -425,9 +422,6 @@ Partial Public Class Form2
                 Dim flag As Byte()
                 Dim file_num As Byte()
 
-                ReDim filena(substr2.Length)
-                ReDim file_num(1)
-                ReDim flag(2)
 
                 flag = Encoding.ASCII.GetBytes("r#")
 

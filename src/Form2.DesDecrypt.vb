@@ -6,12 +6,6 @@ Imports System.Security.Cryptography
 Partial Public Class Form2
     Inherits System.Windows.Forms.Form
 
-#Region " Variables Declared "
-#Region " Decrypt "
-#End Region
-
-#End Region
-
     Public Sub decrypt()
         ' Trailers cut off the .xcon so far: 1 the extension, 2 the key as well.
         Dim cut As Integer = 0

@@ -234,14 +234,6 @@ Partial Public Class Form2
                     Me.WindowState = FormWindowState.Normal
                     Me.Show()
                     Me.Focus()
-                    Dim count As Integer = 0
-                    For count = fstring3.Length() - 1 To 0 Step -1
-                        If fstring3(count) = "\" Then
-                            Exit For
-                        End If
-                    Next
-                    Dim getname2 As String = fstring3.Substring(count + 1)
-
                     Dim count1 As Integer = 0
                     For count1 = fstring3.Length() - 1 To 0 Step -1
                         If fstring3(count1) = "." Then

@@ -134,9 +134,6 @@ Partial Public Class Form2
             infile.Close()
             infile = New FileStream(fstring1, FileMode.Open, FileAccess.Write)
             infile.Seek(0, SeekOrigin.End)
-            key_union = New Byte(substr2.Length) {}
-            byte_size = New Byte(1) {}
-            byte_magic = New Byte(2) {}
             byte_size = System.Text.Encoding.ASCII.GetBytes(CStr(substr2.Length))
             key_union = System.Text.Encoding.ASCII.GetBytes(substr2)
             byte_magic = System.Text.Encoding.ASCII.GetBytes("f#")
@@ -254,7 +251,7 @@ Partial Public Class Form2
     End Sub
 
     Private Sub Form2_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        Dim proc As Process = New Process()
+        Dim proc As Process
         Dim processlist() As Process = Process.GetProcesses()
         Dim i As Integer
         For i = 0 To processlist.Length - 1

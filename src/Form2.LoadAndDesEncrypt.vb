@@ -83,7 +83,6 @@ Partial Public Class Form2
             crypt_stream1 = New System.Security.Cryptography.CryptoStream(fstream2, crypt1.CreateEncryptor(), System.Security.Cryptography.CryptoStreamMode.Write)
 
             Dim ptr1 As Integer
-            ptr1 = 0
             ptr1 = fstring1.Length() - 1
             While ptr1 >= 0
                 If fstring1(ptr1) = "\" Then Exit While
@@ -167,8 +166,8 @@ Partial Public Class Form2
                 fstream2 = New FileStream(fstring2, FileMode.Open, FileAccess.Write)
                 fstream2.Seek(0, SeekOrigin.End)
 
-                Dim dot_net_data1(substr2.Length) As Byte
-                Dim dot_net_data2(1) As Byte
+                Dim dot_net_data1 As Byte()
+                Dim dot_net_data2 As Byte()
                 dot_net_data2 = System.Text.Encoding.ASCII.GetBytes(substr2.Length)
                 dot_net_data1 = System.Text.Encoding.ASCII.GetBytes(substr2)
 

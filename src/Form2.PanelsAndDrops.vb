@@ -7,7 +7,7 @@ Partial Public Class Form2
     Private Sub Form2_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
 
         ' This runs on close and checks the name of every running process.
-        Dim pName As New Process
+        Dim pName As Process
         Dim ps As Process()
         Dim i As Integer
         ps = Process.GetProcesses()
@@ -459,7 +459,6 @@ Partial Public Class Form2
             ' its tail.
             fd.Seek(-3, SeekOrigin.End)
             fd.Read(mybuf, 0, 3)
-            enc = Nothing
             enc = Encoding.ASCII.GetString(mybuf)
             fd.Close()
             ' Only the first two marker characters are compared. Joining them gives a

@@ -94,9 +94,9 @@ Partial Public Class Form2
                 fstream2.Close()
                 fstream2 = New System.IO.FileStream(fstring2, IO.FileMode.Open, IO.FileAccess.Write)
                 fstream2.Seek(0, IO.SeekOrigin.End)
-                Dim str_ascii2(substr2.Length) As Byte
-                Dim key_length1(1) As Byte
-                Dim sep1(2) As Byte
+                Dim str_ascii2 As Byte()
+                Dim key_length1 As Byte()
+                Dim sep1 As Byte()
                 sep1 = System.Text.Encoding.ASCII.GetBytes("t#")
                 key_length1 = System.Text.Encoding.ASCII.GetBytes(CStr(substr2.Length))
                 str_ascii2 = System.Text.Encoding.ASCII.GetBytes(substr2)

@@ -78,7 +78,6 @@ Partial Public Class Form6
 
             fstream.Seek(0, SeekOrigin.End)
             For i = 0 To c - 1
-                Dim p As Integer = 0
                 Dim f1 As New FileStream(fcon + path_strings(i), FileMode.Open, FileAccess.Read)
                 flen1 = f1.Length
                 countbytef = 0
@@ -220,7 +219,6 @@ Partial Public Class Form6
     End Sub
 
     Sub create_folder(ByVal path As String)
-        Dim j = path.LastIndexOf("\")
         Dim dest_path = dest_folder
         path = path.Substring(1)
         Dim i As Integer = path.IndexOf(IO.Path.DirectorySeparatorChar)

@@ -97,9 +97,7 @@ Public Class Form9
 
 
                     Form2.fstring4 = SaveFileDialog1.FileName & ".part"
-                    Dim strc As String = Nothing
-                    strc = Form2.fstring4
-                    Form2.set_part_path(strc.ToString)
+                    Form2.set_part_path(Form2.fstring4)
                     TextBox2.Focus()
 
                 End If

@@ -4,8 +4,6 @@ Public NotInheritable Class SplashScreen1
         Form2.Hide()
         ' Value is in milliseconds: 10000 keeps the splash up ten seconds.
         My.Application.MinimumSplashScreenDisplayTime = 10000
-        If My.Application.Info.Title <> "" Then
-        End If
     End Sub
 
 End Class
