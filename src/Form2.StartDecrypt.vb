@@ -8,19 +8,18 @@ Partial Public Class Form2
     Public Sub start_decrypt(ByVal for_keyf1 As String)
 
         Panel4.Enabled = False
-        Dim lop1 As Integer = 0, sum_ascii As Integer = 0
+        Dim sum_ascii As Integer = 0
         keyf1 = for_keyf1
         Dim gg As Integer
         Dim byte_key(9999) As Byte
         Dim keyf12(for_keyf1.Length) As Byte
-        gg = 0
         For gg = 0 To for_keyf1.Length - 1
             sum_ascii = sum_ascii + 3
             keyf12(gg) = CByte((Convert.ToInt64(for_keyf1(gg)) + (gg + sum_ascii)) Mod 256)
             sum_ascii = sum_ascii - 1
         Next
         Dim byteConverter As New ASCIIEncoding()
-        byteConverter.GetBytes(Encoding.ASCII.GetString(keyf12), lop1, Encoding.ASCII.GetString(keyf12).Length, byte_key, lop1)
+        byteConverter.GetBytes(Encoding.ASCII.GetString(keyf12), 0, Encoding.ASCII.GetString(keyf12).Length, byte_key, 0)
         Dim sha As New SHA1CryptoServiceProvider()
         Dim encrypted_key As Byte() = sha.ComputeHash(byte_key)
         If (File.Exists(drag_path2) = True Or File.Exists(path2) = True) Then

@@ -53,15 +53,15 @@ Partial Public Class Form2
                 If ProgressBar1.Value = 0 Then
                     Me.Label12.Text = ""
                 Else
-                    Dim remain_60 As Integer = (clock1 / 1000) / ProgressBar1.Value * (100 - ProgressBar1.Value)
-                    If remain_60 >= 60 And remain_60 < 3600 Then
+                    Dim remaining As Integer = (clock1 / 1000) / ProgressBar1.Value * (100 - ProgressBar1.Value)
+                    If remaining >= 60 And remaining < 3600 Then
                         Me.Label12.Location = New Point(352, 198)
-                        Me.Label12.Text = (remain_60 \ 60).ToString & "  min.  " & remain_60 Mod 60 & "  sec. Remaining"
-                    ElseIf remain_60 >= 3600 Then
-                        Me.Label12.Text = (remain_60 \ 3600).ToString & "  hrs.  " & (remain_60 Mod 3600) \ 60 & "  min.  " & remain_60 Mod 60 & "  sec. Remaining"
-                    ElseIf remain_60 < 60 Then
+                        Me.Label12.Text = (remaining \ 60).ToString & "  min.  " & remaining Mod 60 & "  sec. Remaining"
+                    ElseIf remaining >= 3600 Then
+                        Me.Label12.Text = (remaining \ 3600).ToString & "  hrs.  " & (remaining Mod 3600) \ 60 & "  min.  " & remaining Mod 60 & "  sec. Remaining"
+                    ElseIf remaining < 60 Then
                         Me.Label12.Location = New Point(392, 198)
-                        Me.Label12.Text = remain_60.ToString & "  sec. Remaining"
+                        Me.Label12.Text = remaining.ToString & "  sec. Remaining"
                     End If
                 End If
             End While
@@ -242,8 +242,6 @@ Partial Public Class Form2
         '                    your built-in encryption/decryption algorithm
 
         Dim prekeyf(9999) As Byte
-        Dim i As Integer = 0
-        Dim j As Integer = 0
         Dim key_length As Integer = for_keyf.Length
         Dim keyftemp(key_length) As Byte
         Dim count1 As Integer = 0
@@ -254,7 +252,7 @@ Partial Public Class Form2
             count2 -= 1
         Next count1
         Dim ensec1 As New System.Text.ASCIIEncoding
-        ensec1.GetBytes(System.Text.Encoding.ASCII.GetString(keyftemp), i, System.Text.Encoding.ASCII.GetString(keyftemp).Length, prekeyf, i)
+        ensec1.GetBytes(System.Text.Encoding.ASCII.GetString(keyftemp), 0, System.Text.Encoding.ASCII.GetString(keyftemp).Length, prekeyf, 0)
         Dim sha_value1 As New Security.Cryptography.SHA1CryptoServiceProvider
         Dim genkey1() As Byte
         genkey1 = sha_value1.ComputeHash(prekeyf)
